@@ -1,0 +1,14 @@
+Namespace BLL
+    Public Class ReportData
+        Public Shared Function GetReportData(StartTime As String, EndTime As String, Project As String) As DataSet
+            Dim sql As String = "select * from viw_Data where SurveryTime =@SurveryTime and SurveryItemName=@SurveryItemName"
+            ' A Nothing argument is sent as an empty string, so the query compares against empty
+            ' text instead of receiving a null parameter value.
+            Dim [paramArray]() As System.Data.SqlClient.SqlParameter = New System.Data.SqlClient.SqlParameter() { _
+            New System.Data.SqlClient.SqlParameter("@SurveryTime", If(StartTime, String.Empty)), _
+            New System.Data.SqlClient.SqlParameter("@SurveryItemName", If(EndTime, String.Empty))}
+
+            Return SoilNET.Framework.Helper.SqlHelper.ExecuteDataset("", CommandType.Text, sql, [paramArray])
+        End Function
+    End Class
+End Namespace

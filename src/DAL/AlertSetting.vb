@@ -1,0 +1,43 @@
+Imports SoilNET.Framework.SQLServerDAL
+Imports SoilNET.Framework.Helper
+Imports StationDAL.Model
+Imports StationDAL.IDAL
+
+Namespace DAL
+    Partial Public Class AlertSetting
+        Inherits DALBase(Of AlertSettingInfo)
+        Implements IAlertSetting
+
+
+        Public Sub New(ByVal cnnString As String)
+            MyBase.New(cnnString)
+        End Sub
+        Public Sub New()
+        End Sub
+        ''' <summary>
+        ''' Returns True only when the count query gives a positive number. A missing result row
+        ''' also gives False.
+        ''' </summary>
+        Public Function getcountbyAlertId(ByVal aid As Guid) As Boolean Implements IDAL.IAlertSetting.getcountbyAlertId
+            Dim ds As DataSet
+            Dim sql As String
+            Dim prams() As SqlClient.SqlParameter
+            sql = "SELECT count(*) FROM dbo.LocateSurveryItem AS a, dbo.SurveryGroup AS b where a.AlertSettingID = @aid or b.AlertSettingID =  @aid"
+
+            prams = {New SqlClient.SqlParameter("@aid", aid)}
+            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, prams)
+            If ds.Tables(0).Rows.Count > 0 Then
+                ' The count is read as text and converted implicitly to Double before the
+                ' comparison.
+                Dim i As Double = ds.Tables(0).Rows(0).Item(0).ToString()
+                If i > 0 Then
+                    Return True
+                Else
+                    Return False
+                End If
+            Else
+                Return False
+            End If
+        End Function
+    End Class
+End Namespace

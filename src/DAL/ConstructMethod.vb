@@ -1,0 +1,23 @@
+Imports SoilNET.Framework.SQLServerDAL
+Imports SoilNET.Framework.Helper
+Imports StationDAL.Model
+Imports StationDAL.IDAL
+
+Namespace DAL
+    Partial Public Class ConstructMethod
+        Inherits SQLBase(Of ConstructMethodInfo)
+        Implements IConstructMethod
+        ''' <summary>
+        ''' Passes the connection string straight to SQLBase.
+        ''' </summary>
+        Public Sub New(ByVal cnnString As String)
+            MyBase.New(cnnString)
+        End Sub
+        ''' <summary>
+        ''' Leaves connection setup to the SQLBase parameterless constructor.
+        ''' </summary>
+        Public Sub New()
+        End Sub
+    End Class
+
+End Namespace

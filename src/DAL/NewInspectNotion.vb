@@ -1,0 +1,44 @@
+Imports StationDAL.Model
+Imports StationDAL.IDAL
+Imports System.Data.SqlClient
+Imports SoilNET.Framework.SQLServerDAL
+Imports SoilNET.Framework.Helper
+
+Namespace DAL
+Public Class NewInspectNotion
+    Inherits SQLBase(Of NewInspectNotionInfo)
+    Implements INewInspectNotion
+
+#Region "构造函数"
+    Public Sub New(ByVal cnnString As String)
+        MyBase.New(cnnString)
+    End Sub
+
+    Public Sub New()
+
+    End Sub
+#End Region
+
+#Region "数据表访问方法"
+
+
+    ''' <summary>
+    ''' Returns every row with this number. An unmatched number gives an empty table.
+    ''' </summary>
+    Public Function GetNewInspectNotionbyNum(ByVal NewInspectNotionNum As String) As System.Collections.Generic.List(Of NewInspectNotionInfo) Implements IDAL.INewInspectNotion.GetNewInspectNotionbyNum
+        Dim sql, strsql As String
+        sql = "SELECT * FROM [NewInspectNotion] WHERE [nvchrNum]=@nvchrNum"
+        ' "< 2 OR > 2" keeps any FreshTime except 2. NULL FreshTime rows are excluded as well,
+        ' because both comparisons are unknown.
+        strsql = sql + " AND (FreshTime < 2 OR FreshTime > 2)"
+        Dim parameters As SqlParameter() = New SqlParameter() {
+        New SqlParameter("@nvchrNum", NewInspectNotionNum)
+        }
+        Dim ds As DataSet = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, strsql, parameters)
+        Return Me.ConvertTableToObject(ds.Tables(0))
+    End Function
+
+#End Region
+
+End Class
+End Namespace

@@ -1,0 +1,44 @@
+Imports StationDAL.Model
+Imports StationDAL.IDAL
+Imports System.Data.SqlClient
+Imports SoilNET.Framework.SQLServerDAL
+Imports SoilNET.Framework.Helper
+
+Namespace DAL
+Public Class NewInspectStaggeredSummary
+    Inherits SQLBase(Of NewInspectStaggeredSummaryInfo)
+    Implements INewInspectStaggeredSummary
+
+#Region "构造函数"
+    Public Sub New(ByVal cnnString As String)
+        MyBase.New(cnnString)
+    End Sub
+
+    Public Sub New()
+
+    End Sub
+#End Region
+
+#Region "数据表访问方法"
+
+
+    ''' <summary>
+    ''' Returns all rows with this number as a list. An unmatched number gives an empty table.
+    ''' </summary>
+    Public Function GetNewInspectStaggeredSummarybyNum(ByVal NewInspectStaggeredSummaryNum As String) As System.Collections.Generic.List(Of NewInspectStaggeredSummaryInfo) Implements IDAL.INewInspectStaggeredSummary.GetNewInspectStaggeredSummarybyNum
+        Dim sql, strsql As String
+        sql = "SELECT * FROM [NewInspectStaggeredSummary] WHERE [nvchrNum]=@nvchrNum"
+        ' "< 2 OR > 2" keeps any FreshTime value except 2. It also excludes rows where FreshTime
+        ' is NULL, because SQL treats both comparisons as unknown.
+        strsql = sql + " AND (FreshTime < 2 OR FreshTime > 2)"
+        Dim parameters As SqlParameter() = New SqlParameter() {
+        New SqlParameter("@nvchrNum", NewInspectStaggeredSummaryNum)
+        }
+        Dim ds As DataSet = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, strsql, parameters)
+        Return Me.ConvertTableToObject(ds.Tables(0))
+    End Function
+
+#End Region
+
+End Class
+End Namespace
