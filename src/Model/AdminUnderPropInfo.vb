@@ -2,6 +2,7 @@ Imports SoilNET.Framework.ModelBase.Attributes
 Namespace Model
 <Serializable()>
 <DatabaseTableAttribute("AdminUnderProp")> Public Class AdminUnderPropInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 	''' <summary>
 	''' The key has IsIdentity set to False, so the caller supplies the Guid before the row is
 	''' saved.

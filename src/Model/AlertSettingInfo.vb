@@ -8,6 +8,7 @@ Namespace Model
 <Serializable()>
 <DatabaseTableAttribute("AlertSetting")>
 Public Class AlertSettingInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 
 	Private m_AlertSettingID As Guid
 	<DatabaseFieldAttribute("AlertSettingID", Length:=16, Type:="uniqueidentifier", IsPK:=True, IsIdentity:=False)>

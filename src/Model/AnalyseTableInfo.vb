@@ -8,6 +8,7 @@ Namespace Model
 <Serializable()>
 <DatabaseTableAttribute("AnalyseTable")>
 Public Class AnalyseTableInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 
 	''' <summary>
 	''' The week number is text of up to 50 characters, so sorting it as a string puts "10" before

@@ -8,6 +8,7 @@ Namespace Model
 <DatabaseTable("BolsterInfo")> _
 <Serializable()> _
 Public Class BolsterInfoInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 #Region "Model"
 
     Private m_BolsterID As Guid

@@ -8,6 +8,7 @@ Namespace Model
 <DatabaseTable("BuildDig")> _
 <Serializable()> _
 Public Class BuildDigInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 
     Private m_BuildDigID As Guid
     ''' <summary>

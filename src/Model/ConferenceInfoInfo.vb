@@ -8,6 +8,7 @@ Namespace Model
 <DatabaseTable("ConferenceInfo")> _
 <Serializable()> _
 Public Class ConferenceInfoInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 #Region "Model"
 
     Private m_ConferenceInfoID As Guid

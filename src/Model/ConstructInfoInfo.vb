@@ -9,6 +9,7 @@ Namespace Model
 <DatabaseTable("ConstructInfo")> _
 <Serializable()> _
 Public Class ConstructInfoInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 #Region "Model"
 
     ''' <summary>

@@ -9,6 +9,7 @@ Namespace Model
 <DatabaseTable("ConstructMethod")> _
 <Serializable()> _
 Public Class ConstructMethodInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 #Region "Model"
 
     Private m_ConstructMethodID As Guid

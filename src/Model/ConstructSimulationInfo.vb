@@ -7,6 +7,7 @@ Namespace Model
 <DatabaseTable("ConstructSimulation")> _
 <Serializable()> _
 Public Class ConstructSimulationInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 #Region "Model"
 
     Private m_ID As Guid

@@ -8,6 +8,7 @@ Namespace Model
 <DatabaseTable("ConvergenceInfo")> _
 <Serializable()> _
 Public Class ConvergenceInfoInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
     Private m_id As Guid
     ''' <summary>
     ''' id

@@ -7,6 +7,7 @@ Namespace Model
 <DatabaseTable("CurveColor")> _
 <Serializable()> _
 Public Class CurveColorInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 #Region "Model"
 
     Private m_CurveColorID As Guid

@@ -9,6 +9,7 @@ Namespace Model
 <DatabaseTable("DiggingProgressInfo")> _
 <Serializable()> _
 Public Class DiggingProgressInfoInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 #Region "Model"
 
     Private m_ID As Guid

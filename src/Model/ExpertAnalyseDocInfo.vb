@@ -7,6 +7,7 @@ Namespace Model
 <DatabaseTable("ExpertAnalyseDoc")> _
 <Serializable()> _
 Public Class ExpertAnalyseDocInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 
 
 #Region "Model"

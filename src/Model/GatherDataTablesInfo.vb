@@ -8,6 +8,7 @@ Namespace Model
 <DatabaseTable("GatherDataTables")> _
 <Serializable()> _
 Public Class GatherDataTablesInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 
 #Region "Model"
 

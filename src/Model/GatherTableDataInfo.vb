@@ -8,6 +8,7 @@ Namespace Model
     <Serializable()> _
     <DatabaseTableAttribute("GatherTableData")> _
     Public Class GatherTableDataInfo
+        Implements SoilNET.Framework.IDAL.IModelBase
 #Region " Private Members "
         ''' <summary>
         ''' One stored cell value of a gathered table, mapped to the GatherTableData table. The

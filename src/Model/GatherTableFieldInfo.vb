@@ -8,6 +8,7 @@ Namespace Model
     <Serializable()> _
     <DatabaseTableAttribute("GatherTableField")> _
     Public Class GatherTableFieldInfo
+        Implements SoilNET.Framework.IDAL.IModelBase
 #Region " Private Members "
         ''' <summary>
         ''' One named field of a gathered table, mapped to GatherTableField. GatherTableID holds the

@@ -8,6 +8,7 @@ Namespace Model
     <Serializable()> _
     <DatabaseTableAttribute("GatherTable")> _
     Public Class GatherTableInfo
+        Implements SoilNET.Framework.IDAL.IModelBase
 #Region " Private Members "
         ''' <summary>
         ''' Header record of a gathered table, mapped to GatherTable. Field records carry the same

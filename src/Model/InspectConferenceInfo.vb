@@ -8,6 +8,7 @@ Namespace Model
     <Serializable()> _
     <DatabaseTableAttribute("InspectConference")> _
     Public Class InspectConferenceInfo
+        Implements SoilNET.Framework.IDAL.IModelBase
 #Region " Private Members "
         ''' <summary>
         ''' A meeting record in InspectConference. Because the class is Serializable, the ntext

@@ -8,6 +8,7 @@ Namespace Model
     <Serializable()> _
     <DatabaseTableAttribute("InspectMemo")> _
     Public Class InspectMemoInfo
+        Implements SoilNET.Framework.IDAL.IModelBase
 #Region " Private Members "
         ''' <summary>
         ''' A memo record in InspectMemo. HostComp and RecieveComp keep their spelling, which is

@@ -9,6 +9,7 @@ Namespace Model
     <Serializable()> _
     <DatabaseTableAttribute("InspectScheme")> _
     Public Class InspectSchemeInfo
+        Implements SoilNET.Framework.IDAL.IModelBase
 #Region " Private Members "
         ''' <summary>
         ''' An inspection scheme row in InspectScheme: name, number, free-form content and a memo.

@@ -8,6 +8,7 @@ Namespace Model
     <Serializable()> _
     <DatabaseTableAttribute("Inspect_MonthReport")> _
     Public Class Inspect_MonthReportInfo
+        Implements SoilNET.Framework.IDAL.IModelBase
 #Region " Private Members "
         ''' <summary>
         ''' A monthly report row in Inspect_MonthReport. Because the class is Serializable, the long

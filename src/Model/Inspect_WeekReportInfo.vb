@@ -8,6 +8,7 @@ Namespace Model
     <Serializable()> _
     <DatabaseTableAttribute("Inspect_WeekReport")> _
     Public Class Inspect_WeekReportInfo
+        Implements SoilNET.Framework.IDAL.IModelBase
 #Region " Private Members "
         ''' <summary>
         ''' A weekly report row in Inspect_WeekReport. WeekNum is declared first, but the key is

@@ -10,6 +10,7 @@ Namespace Model
     <Serializable()> _
     <DatabaseTableAttribute("LocateSurveryItem")> _
     Public Class LocateSurveryItemInfo
+        Implements SoilNET.Framework.IDAL.IModelBase
 #Region " Private Members "
         ''' <summary>
         ''' A survey item at a survey point, holding the keys of its location, item, alert setting

@@ -4,6 +4,7 @@ Namespace Model
 ''' Table:MineByPeople
 ''' </summary>
 <Serializable(), SoilNET.Framework.ModelBase.Attributes.DatabaseTable("MineByPeople")> Public Class MineByPeopleInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
     ''' <summary>
     ''' Maps one row of MineByPeople. Its key column is named MineDigID, the same name as the key of
     ''' MineDigInfo, but the two classes map to separate tables. The key is not an identity column,

@@ -4,6 +4,7 @@ Namespace Model
 ''' Table:MineDig
 ''' </summary>
 <Serializable(), SoilNET.Framework.ModelBase.Attributes.DatabaseTable("MineDig")> Public Class MineDigInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
     ''' <summary>
     ''' Maps one row of MineDig. It has the same column names as MineByPeopleInfo, but the
     ''' measurement columns here are int rather than float. The key is not an identity column, so it

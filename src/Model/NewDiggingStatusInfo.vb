@@ -4,6 +4,7 @@ Namespace Model
 ''' Table:NewDiggingStatus
 ''' </summary>
 <Serializable(), SoilNET.Framework.ModelBase.Attributes.DatabaseTable("NewDiggingStatus")> Public Class NewDiggingStatusInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
     ''' <summary>
     ''' Maps one row of NewDiggingStatus. It has the same columns as NewInspectDiaryInfo apart from
     ''' the key name. The key is not an identity column, so its value comes from this object.

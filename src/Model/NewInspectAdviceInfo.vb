@@ -4,6 +4,7 @@ Namespace Model
 ''' Table:NewInspectAdvice
 ''' </summary>
 <Serializable(), SoilNET.Framework.ModelBase.Attributes.DatabaseTable("NewInspectAdvice")> Public Class NewInspectAdviceInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
     ''' <summary>
     ''' Maps one row of NewInspectAdvice. Its columns match NewInspectDiaryInfo apart from the key
     ''' name. The key is not an identity column, so it is taken from this object.

@@ -4,6 +4,7 @@ Namespace Model
 ''' Table:NewInspectNotion
 ''' </summary>
 <Serializable(), SoilNET.Framework.ModelBase.Attributes.DatabaseTable("NewInspectNotion")> Public Class NewInspectNotionInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
     ''' <summary>
     ''' Maps one row of NewInspectNotion, with property names equal to the column names.
     ''' InspectNotionID is the key and is not an identity column, so its value comes from this

@@ -4,6 +4,7 @@ Namespace Model
 ''' Table:NewInspectStaggeredSummary
 ''' </summary>
 <Serializable(), SoilNET.Framework.ModelBase.Attributes.DatabaseTable("NewInspectStaggeredSummary")> Public Class NewInspectStaggeredSummaryInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
     ''' <summary>
     ''' Maps one row of NewInspectStaggeredSummary. Its columns match NewInspectDiaryInfo apart from
     ''' the key name. IsIdentity is False, so the key value comes from this object.

@@ -4,6 +4,7 @@ Namespace Model
 ''' Table:NewInspectSumupReport
 ''' </summary>
 <Serializable(), SoilNET.Framework.ModelBase.Attributes.DatabaseTable("NewInspectSumupReport")> Public Class NewInspectSumupReportInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
     ''' <summary>
     ''' Maps one row of NewInspectSumupReport. Its columns match NewInspectDiaryInfo apart from the
     ''' key name. IsIdentity is False, so this object supplies the key value.

@@ -9,6 +9,7 @@ Namespace Model
 <DatabaseTable("PositionInfo")> _
 <Serializable()> _
 Public Class PositionInfoInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 
 #Region "Model"
     Private m_id As System.Guid

@@ -10,6 +10,7 @@ Namespace Model
 <DatabaseTable("ProgramInfo")> _
 <Serializable()> _
 Public Class ProgramInfoInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 #Region "Model"
     Private m_ProgramID As System.Guid
     Private m_ProgramName As String

@@ -9,6 +9,7 @@ Namespace Model
 <DatabaseTable("ProgramInfomation")> _
 <Serializable()> _
 Public Class ProgramInfomationInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 
 #Region "Model"
     Private m_ProgramID As System.Guid

@@ -8,6 +8,7 @@ Namespace Model
 <DatabaseTable("ProgramOrgInfo")> _
 <Serializable()> _
 Public Class ProgramOrgInfoInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 
 #Region "Model"
     Private m_ProgramOrgInfoID As System.Guid

@@ -4,6 +4,7 @@ Namespace Model
 ''' Table:ProgramStatus
 ''' </summary>
 <Serializable(), SoilNET.Framework.ModelBase.Attributes.DatabaseTable("ProgramStatus")> Public Class ProgramStatusInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
     ''' <summary>
     ''' This field has no DatabaseField attribute, so it is not a mapped column. Because the class
     ''' is Serializable, binary serialization still writes this field, so ConstructMethodInfo must

@@ -4,6 +4,7 @@ Namespace Model
 ''' Table:ProjectBasicInfo
 ''' </summary>
 <Serializable(), SoilNET.Framework.ModelBase.Attributes.DatabaseTable("ProjectBasicInfo")> Public Class ProjectBasicInfoInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
     ''' <summary>
     ''' Maps one row of ProjectBasicInfo. Each row pairs a FieldName with KeyValue and SecValue
     ''' strings. The key is not an identity column, so ID comes from this object.

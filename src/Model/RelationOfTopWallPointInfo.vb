@@ -7,6 +7,7 @@ Namespace Model
 <Serializable()> _
    <DatabaseTable("RelationOfTopWallPoint")> _
 Public Class RelationOfTopWallPointInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
     Private m_relationId As Guid
 
     ''' <summary>

@@ -6,6 +6,7 @@ Namespace Model
 <Serializable()> _
    <DatabaseTable("SMS_SendSMS")> _
 Public Class SMS_SendSMSInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 
     Private m_SMSID As Guid
 

@@ -8,6 +8,7 @@ Namespace Model
 <Serializable()> _
    <DatabaseTable("ShieldRing")> _
 Public Class ShieldRingInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 
     Private m_ShieldRingId As Guid
 

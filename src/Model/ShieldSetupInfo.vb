@@ -7,6 +7,7 @@ Namespace Model
 <Serializable()> _
    <DatabaseTable("ShieldSetup")> _
 Public Class ShieldSetupInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 
     Private m_ShieldSetupId As Guid
 

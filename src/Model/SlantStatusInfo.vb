@@ -7,6 +7,7 @@ Namespace Model
 <Serializable()> _
   <DatabaseTable("SlantStatus")> _
 Public Class SlantStatusInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
     ''' <summary>
     ''' Neither object is a column. Setting one does not update SurveryTimeID or SurveryGroup, so
     ''' keep each pair in step by hand.

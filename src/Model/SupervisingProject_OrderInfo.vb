@@ -11,6 +11,7 @@ Namespace Model
 	<Serializable()> _
 	<DatabaseTable("SupervisingProject_Order") > _
 	Public Class SupervisingProject_OrderInfo
+	    Implements SoilNET.Framework.IDAL.IModelBase
 
 
 #Region "Model"

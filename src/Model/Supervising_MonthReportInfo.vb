@@ -11,6 +11,7 @@ Namespace Model
 	<Serializable()> _
 	<DatabaseTable("Supervising_MonthReport") > _
 	Public Class Supervising_MonthReportInfo
+	    Implements SoilNET.Framework.IDAL.IModelBase
 
 
 #Region "Model"

@@ -11,6 +11,7 @@ Namespace Model
 	<Serializable()> _
 	<DatabaseTable("Supervising_Note") > _
 	Public Class Supervising_NoteInfo
+	    Implements SoilNET.Framework.IDAL.IModelBase
 
 
 #Region "Model"

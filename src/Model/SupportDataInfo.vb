@@ -11,6 +11,7 @@ Namespace Model
 	<Serializable()> _
 	<DatabaseTable("SupportData") > _
 	Public Class SupportDataInfo
+	    Implements SoilNET.Framework.IDAL.IModelBase
 
 
 #Region "Model"

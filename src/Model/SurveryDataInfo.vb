@@ -8,6 +8,7 @@ Namespace Model
 <Serializable()> _
 <DatabaseTable("SurveryData")> _
 Public Class SurveryDataInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 
     ''' <summary>
     ''' Setting this object does not update SurveryPointID. When building a row by hand, set both so

@@ -8,6 +8,7 @@ Namespace Model
 <Serializable()> _
 <DatabaseTable("SurveryGroup")> _
 Public Class SurveryGroupInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 
     ''' <summary>
     ''' Not a column. Setting it leaves LocateSurveryItem unchanged, so the object and the ID can

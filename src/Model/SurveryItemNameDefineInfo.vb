@@ -11,6 +11,7 @@ Namespace Model
 	<Serializable()> _
 	<DatabaseTable("SurveryItemNameDefine") > _
 	Public Class SurveryItemNameDefineInfo
+	    Implements SoilNET.Framework.IDAL.IModelBase
 
 
 #Region "Model"

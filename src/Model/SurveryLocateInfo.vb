@@ -8,6 +8,7 @@ Namespace Model
 <Serializable()> _
 <DatabaseTable("SurveryLocate")> _
 Public Class SurveryLocateInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 
 
     ''' <summary>

@@ -10,6 +10,7 @@ Namespace Model
     <Serializable()> _
     <DatabaseTable("SurveryPoint")> _
     Public Class SurveryPointInfo
+        Implements SoilNET.Framework.IDAL.IModelBase
 
 
         ''' <summary>

@@ -9,6 +9,7 @@ Namespace Model
     <Serializable()> _
     <DatabaseTable("SurveryTime")> _
     Public Class SurveryTimeInfo
+        Implements SoilNET.Framework.IDAL.IModelBase
 
         <DatabaseField("SurveryTimeID", Length:=16, Type:="uniqueidentifier", IsPK:=True, IsIdentity:=False)> _
         Public Property SurveryTimeID() As System.Guid

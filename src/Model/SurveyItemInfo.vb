@@ -9,6 +9,7 @@ Namespace Model
     <Serializable()> _
     <DatabaseTable("SurveyItem")> _
     Public Class SurveyItemInfo
+        Implements SoilNET.Framework.IDAL.IModelBase
 
         <DatabaseField("SurveryItemID", Length:=16, Type:="uniqueidentifier", IsPK:=True, IsIdentity:=False)> _
         Public Property SurveryItemID() As System.Guid

@@ -10,6 +10,7 @@ Namespace Model
     <Serializable()> _
     <DatabaseTable("SurveyLogForSZ")> _
     Public Class SurveyLogForSZInfo
+        Implements SoilNET.Framework.IDAL.IModelBase
 
         <DatabaseField("SurveyLogForSZID", Length:=16, Type:="uniqueidentifier", IsPK:=True, IsIdentity:=False)> _
         Public Property SurveyLogForSZID() As System.Guid

@@ -10,6 +10,7 @@ Namespace Model
     <Serializable()> _
     <DatabaseTable("SurveyLog")> _
     Public Class SurveyLogInfo
+        Implements SoilNET.Framework.IDAL.IModelBase
 
         <DatabaseField("SurveyLogID", Length:=16, Type:="uniqueidentifier", IsPK:=True, IsIdentity:=False)> _
         Public Property SurveyLogID() As System.Guid

@@ -10,6 +10,7 @@ Namespace Model
     <Serializable()> _
     <DatabaseTable("SurveyWorkLog")> _
     Public Class SurveyWorkLogInfo
+        Implements SoilNET.Framework.IDAL.IModelBase
 
         <DatabaseField("SurveyLogID", Length:=16, Type:="uniqueidentifier", IsPK:=True, IsIdentity:=False)> _
         Public Property SurveyLogID() As System.Guid

@@ -9,6 +9,7 @@ Namespace Model
     <Serializable()> _
     <DatabaseTable("Syn_table")> _
     Public Class Syn_tableInfo
+        Implements SoilNET.Framework.IDAL.IModelBase
 
         ''' <summary>
         ''' The column is varchar, not nvarchar, so characters outside the database code page may

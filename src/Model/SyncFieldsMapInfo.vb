@@ -9,6 +9,7 @@ Namespace Model
     <Serializable()> _
     <DatabaseTable("SyncFieldsMap")> _
     Public Class SyncFieldsMapInfo
+        Implements SoilNET.Framework.IDAL.IModelBase
 
         <DatabaseField("SyncFieldsMapID", Length:=16, Type:="uniqueidentifier", IsPK:=True, IsIdentity:=False)> _
         Public Property SyncFieldsMapID() As System.Guid

@@ -6,6 +6,7 @@ Namespace Model
 ''' </summary>
 <Serializable(), DatabaseTable("SyncItem")> _
 Public Class SyncItemInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 #Region "Member Variables"
 
     ''' <summary>

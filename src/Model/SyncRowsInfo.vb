@@ -6,6 +6,7 @@ Namespace Model
 ''' </summary>
 <Serializable(), DatabaseTable("SyncRows")> _
 Public Class SyncRowsInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 #Region "Member Variables"
 
     ''' <summary>

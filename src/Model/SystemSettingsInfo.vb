@@ -11,6 +11,7 @@ Namespace Model
 	<Serializable()> _
 	<DatabaseTable("SystemSettings") > _
 	Public Class SystemSettingsInfo
+	    Implements SoilNET.Framework.IDAL.IModelBase
 
 
 #Region "Model"

@@ -11,6 +11,7 @@ Namespace Model
 	<Serializable()> _
 	<DatabaseTable("TBMRingInfo") > _
 	Public Class TBMRingInfoInfo
+	    Implements SoilNET.Framework.IDAL.IModelBase
 
 
 #Region "Model"

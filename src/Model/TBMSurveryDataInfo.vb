@@ -6,6 +6,7 @@ Namespace Model
 ''' </summary>
 <Serializable(), DatabaseTable("TBMSurveryData")> _
 Public Class TBMSurveryDataInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 #Region "Member Variables"
 
     ''' <summary>

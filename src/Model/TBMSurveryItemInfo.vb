@@ -11,6 +11,7 @@ Namespace Model
 	<Serializable()> _
 	<DatabaseTable("TBMSurveryItem") > _
 	Public Class TBMSurveryItemInfo
+	    Implements SoilNET.Framework.IDAL.IModelBase
 
 
 #Region "Model"

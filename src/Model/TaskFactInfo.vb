@@ -6,6 +6,7 @@ Namespace Model
 ''' </summary>
 <Serializable(), DatabaseTable("TaskFact")> _
 Public Class TaskFactInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 #Region "Member Variables"
 
     ''' <summary>

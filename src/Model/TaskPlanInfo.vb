@@ -6,6 +6,7 @@ Namespace Model
 ''' </summary>
 <Serializable(), DatabaseTable("TaskPlan")> _
 Public Class TaskPlanInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 #Region "Member Variables"
 
     ''' <summary>

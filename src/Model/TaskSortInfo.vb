@@ -11,6 +11,7 @@ Namespace Model
     <Serializable()> _
     <DatabaseTable("TaskSort")> _
     Public Class TaskSortInfo
+        Implements SoilNET.Framework.IDAL.IModelBase
 
 
 #Region "Model"

@@ -11,6 +11,7 @@ Namespace Model
     <Serializable()> _
     <DatabaseTable("Tunnel_Data")> _
    Public Class Tunnel_DataInfo
+       Implements SoilNET.Framework.IDAL.IModelBase
 
 
 #Region "Model"

@@ -11,6 +11,7 @@ Namespace Model
     <Serializable()> _
     <DatabaseTable("Tunnel_Item")> _
   Public Class Tunnel_ItemInfo
+      Implements SoilNET.Framework.IDAL.IModelBase
 
 
 #Region "Model"

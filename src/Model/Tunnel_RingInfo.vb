@@ -10,6 +10,7 @@ Namespace Model
 <DatabaseTableAttribute("Tunnel_RingInfo")> _
 <Serializable()> _
 Public Class Tunnel_RingInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 
     ''' <summary>
     ''' Defaults to Guid.Empty. The attribute marks it as the key and not an identity column, so the
@@ -176,6 +177,7 @@ End Class
 <Serializable()> _
 <DatabaseTableAttribute("TunnelInfo")> _
 Public Class TunnelInfoInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 
 #Region "Model"
 
@@ -259,6 +261,7 @@ End Class
 <Serializable()> _
 <DatabaseTableAttribute("TunnelInfomation")> _
 Public Class TunnelInfomationInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
 
 #Region "Model"
 

@@ -4,6 +4,7 @@ Namespace Model
 ''' Table:exlDataSetting
 ''' </summary>
 <Serializable(), SoilNET.Framework.ModelBase.Attributes.DatabaseTable("exlDataSetting")> Public Class exlDataSettingInfo
+    Implements SoilNET.Framework.IDAL.IModelBase
     ''' <summary>
     ''' Maps one row of exlDataSetting. Only exlDataId is the key. SurveyItemNameId and exlSettingId
     ''' are plain columns, and nothing in this mapping marks them as unique.

@@ -1,0 +1,5 @@
+Namespace IDAL
+    Public Interface IAlertSetting
+        Function getcountbyAlertId(ByVal aid As Guid) As Boolean
+    End Interface
+End Namespace

@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface IConstructInfo
+    End Interface
+End Namespace

@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface IConstructMethod
+    End Interface
+End Namespace

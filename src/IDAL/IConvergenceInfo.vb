@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface IConvergenceInfo
+    End Interface
+End Namespace

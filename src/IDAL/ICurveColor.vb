@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface ICurveColor
+    End Interface
+End Namespace

@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface IGatherDataTables
+    End Interface
+End Namespace

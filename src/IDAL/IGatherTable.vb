@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface IGatherTable
+    End Interface
+End Namespace

@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface IGatherTableData
+    End Interface
+End Namespace

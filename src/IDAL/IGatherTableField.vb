@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface IGatherTableField
+    End Interface
+End Namespace

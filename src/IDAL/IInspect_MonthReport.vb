@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface IInspect_MonthReport
+    End Interface
+End Namespace

@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface IMineDig
+    End Interface
+End Namespace

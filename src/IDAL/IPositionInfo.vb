@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface IPositionInfo
+    End Interface
+End Namespace

@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface IProgramInfo
+    End Interface
+End Namespace

@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface IProgramInfomation
+    End Interface
+End Namespace

@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface IProgramOrgInfo
+    End Interface
+End Namespace

@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface IProgramStatus
+    End Interface
+End Namespace

@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface IRelationOfTopWallPoint
+    End Interface
+End Namespace

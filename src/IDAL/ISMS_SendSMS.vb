@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface ISMS_SendSMS
+    End Interface
+End Namespace

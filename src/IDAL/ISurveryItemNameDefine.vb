@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface ISurveryItemNameDefine
+    End Interface
+End Namespace

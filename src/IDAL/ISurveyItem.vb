@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface ISurveyItem
+    End Interface
+End Namespace

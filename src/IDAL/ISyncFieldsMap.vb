@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface ISyncFieldsMap
+    End Interface
+End Namespace

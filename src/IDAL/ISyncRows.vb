@@ -1,0 +1,5 @@
+Namespace IDAL
+    Public Interface ISyncRows
+        Sub ClearData()
+    End Interface
+End Namespace

@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface ISystemSettings
+    End Interface
+End Namespace

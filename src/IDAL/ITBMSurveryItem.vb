@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface ITBMSurveryItem
+    End Interface
+End Namespace

@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface ITaskFact
+    End Interface
+End Namespace

@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface ITunnelInfo
+    End Interface
+End Namespace

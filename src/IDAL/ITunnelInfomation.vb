@@ -1,0 +1,4 @@
+Namespace IDAL
+    Public Interface ITunnelInfomation
+    End Interface
+End Namespace
