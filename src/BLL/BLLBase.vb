@@ -198,7 +198,7 @@ Namespace BLL
         Public Sub UpdataSyn_Table()
             If (SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2") Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType().Name))
-                Dim result As Object = SharedBLL.StationWo.callMethod("GeSimpletALlObjects")
+                Dim result As Object = SharedBLL.StationWo.callMethod("UpdataSyn_Table")
             Else
                 If (Me.call_mode = 1) Then
                     Return
@@ -382,7 +382,7 @@ Namespace BLL
         End Function
 
         Public Function SelectCount(ByVal ConditionString As String, ByVal sqlprameters() As SqlClient.SqlParameter) As Integer
-            Return myDal.SelectCount()
+            Return myDal.SelectCount(ConditionString, sqlprameters)
         End Function
 
         Public Function GetObjectByCondition(ByVal ConditionString As String, ByVal sqlprameters() As SqlClient.SqlParameter, ByVal strOrder As String, ByVal startRowIndex As Integer, ByVal maximumRows As Integer) As System.Collections.Generic.List(Of T)
@@ -390,7 +390,7 @@ Namespace BLL
         End Function
 
         Public Function SelectCount(ByVal ConditionString As String, ByVal sqlprameters() As SqlClient.SqlParameter, ByVal strOrder As String) As Integer
-            Return myDal.SelectCount()
+            Return myDal.SelectCount(ConditionString, sqlprameters)
         End Function
 
         Public Function GetSimpleObjectByCondition(ByVal ConditionString As String, ByVal sqlprameters() As SqlClient.SqlParameter, ByVal strOrder As String, ByVal startRowIndex As Integer, ByVal maximumRows As Integer) As System.Collections.Generic.List(Of T)
@@ -408,11 +408,11 @@ Namespace BLL
         End Function
 
         Public Function SelectCount(ByVal ConditionString As String, ByVal byteprameters() As Byte) As Integer
-            Return myDal.SelectCount()
+            Return myDal.SelectCount(ConditionString, Utility.WsHelper.ConvertWsKeyValueToSqlParameter(Utility.WsHelper.DeserializeObjectOfBytes(byteprameters)))
         End Function
 
         Public Function SelectCount(ByVal ConditionString As String, ByVal byteprameters() As Byte, ByVal strOrder As String) As Integer
-            Return myDal.SelectCount()
+            Return myDal.SelectCount(ConditionString, Utility.WsHelper.ConvertWsKeyValueToSqlParameter(Utility.WsHelper.DeserializeObjectOfBytes(byteprameters)))
         End Function
 
         Public Function GetObjectBySql(ByVal sql As String) As T
@@ -439,7 +439,7 @@ Namespace BLL
             retKeyValue.key = New String(0) {""}
             retKeyValue.value = New Object(0) {Nothing}
             DirectCast(retKeyValue.value, Object())(0) = myDal.GetObjectByCondition(startRowIndex + 1, maximumRows, ConditionString, sqlprameters)
-            retKeyValue.key(0) = myDal.SelectCount().ToString()
+            retKeyValue.key(0) = myDal.SelectCount(ConditionString, sqlprameters).ToString()
             Return retKeyValue
         End Function
 
@@ -449,7 +449,7 @@ Namespace BLL
             retKeyValue.key = New String(0) {""}
             retKeyValue.value = New Object(0) {Nothing}
             DirectCast(retKeyValue.value, Object())(0) = myDal.GetObjectByCondition(startRowIndex + 1, maximumRows, ConditionString, sqlprameters, strOrder)
-            retKeyValue.key(0) = myDal.SelectCount().ToString()
+            retKeyValue.key(0) = myDal.SelectCount(ConditionString, sqlprameters).ToString()
             Return retKeyValue
         End Function
 
@@ -459,7 +459,7 @@ Namespace BLL
             retKeyValue.key = New String(0) {""}
             retKeyValue.value = New Object(0) {Nothing}
             DirectCast(retKeyValue.value, Object())(0) = myDal.GetSimpleObjectByCondition(startRowIndex + 1, maximumRows, ConditionString, sqlprameters, strOrder)
-            retKeyValue.key(0) = myDal.SelectCount().ToString()
+            retKeyValue.key(0) = myDal.SelectCount(ConditionString, sqlprameters).ToString()
             Return retKeyValue
         End Function
 
@@ -470,7 +470,7 @@ Namespace BLL
             retKeyValue.key = New String(0) {""}
             retKeyValue.value = New Object(0) {Nothing}
             DirectCast(retKeyValue.value, Object())(0) = myDal.GetObjectByCondition(startRowIndex + 1, maximumRows, ConditionString, sqlprameters)
-            retKeyValue.key(0) = myDal.SelectCount().ToString()
+            retKeyValue.key(0) = myDal.SelectCount(ConditionString, sqlprameters).ToString()
             Return retKeyValue
         End Function
 
@@ -481,7 +481,7 @@ Namespace BLL
             retKeyValue.key = New String(0) {""}
             retKeyValue.value = New Object(0) {Nothing}
             DirectCast(retKeyValue.value, Object())(0) = myDal.GetObjectByCondition(startRowIndex + 1, maximumRows, ConditionString, sqlprameters, strOrder)
-            retKeyValue.key(0) = myDal.SelectCount().ToString()
+            retKeyValue.key(0) = myDal.SelectCount(ConditionString, sqlprameters).ToString()
             Return retKeyValue
         End Function
 

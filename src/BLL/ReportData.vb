@@ -8,7 +8,7 @@ Namespace BLL
             New System.Data.SqlClient.SqlParameter("@SurveryTime", If(StartTime, String.Empty)), _
             New System.Data.SqlClient.SqlParameter("@SurveryItemName", If(EndTime, String.Empty))}
 
-            Return SoilNET.Framework.Helper.SqlHelper.ExecuteDataset("", CommandType.Text, sql, [paramArray])
+            Return SoilNET.Framework.Helper.SqlHelper.ExecuteDataset(SharedBLL.Staconnstring, CommandType.Text, sql, [paramArray])
         End Function
     End Class
 End Namespace

@@ -146,6 +146,7 @@ Namespace BLL
         Public MineByPeple As MineByPeople
 
         Public ShieldRing As ShieldRing
+        Public RelationOfTopWallPoint As RelationOfTopWallPoint
         Public ConstructSimulation As ConstructSimulation
 
         Public Shared _locallogin As String
@@ -420,6 +421,9 @@ Namespace BLL
 
             Me.ShieldRing = New ShieldRing(cnnString)
             Me.ShieldRing.BLLInstance = Me
+
+            Me.RelationOfTopWallPoint = New RelationOfTopWallPoint(cnnString)
+            Me.RelationOfTopWallPoint.BLLInstance = Me
 
             Me.ConstructSimulation = New ConstructSimulation(cnnString)
             Me.ConstructSimulation.BLLInstance = Me

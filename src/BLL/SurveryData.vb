@@ -16,7 +16,15 @@ Namespace BLL
 		Inherits BLLBase(Of Model.SurveryDataInfo, DAL.SurveryData)
 
         Sub DelectPointData(ByVal pointName As String, ByVal timeID As Guid)
-
+            If LocalLogin = "1" Or LocalLogin = "2" Then
+                StationWo.setType(System.Type.GetType("StationDAL.BLL." & Me.GetType.Name))
+                StationWo.callMethod("DelectPointData", New Object() {pointName, timeID})
+            Else
+                For Each row As DataRow In myDal.GetPointIdByPointName(pointName).Rows
+                    Dim data As Model.SurveryDataInfo = myDal.IsPointDataExisted(row(0), timeID)
+                    If data IsNot Nothing Then Delete(data)
+                Next
+            End If
         End Sub
         '拓展属性
         Protected Overrides Function ExpandProperty(ByVal obj As Model.SurveryDataInfo) As Model.SurveryDataInfo

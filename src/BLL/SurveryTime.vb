@@ -266,6 +266,12 @@ Public Class SurveryTime
     End Function
 
     Public Function GetSurveryTimeByData() As List(Of Model.SurveryTimeInfo)
+        If LocalLogin = "1" Or LocalLogin = "2" Then
+            StationWo.setType(System.Type.GetType("StationDAL.BLL." + Me.GetType.Name))
+            Return StationWo.callMethod("GetSurveryTimeByData", Nothing)
+        Else
+            Return myDal.GetHasDataSurveryTimeList()
+        End If
     End Function
 
 End Class

@@ -58,9 +58,7 @@ Namespace BLL
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
                 Dim result As DataSet
-                ' connstring is used only on the local branch and is not passed to the remote
-                ' call.
-                result = SharedBLL.StationWo.callMethod("GetLocalSynTable", Nothing)
+                result = SharedBLL.StationWo.callMethod("GetLocalSynTable", connstring)
                 Return result
             Else
                 Return myDal.GetLocalSynTable(connstring)

@@ -32,7 +32,7 @@ Public Class SyncItem
             result = SharedBLL.StationWo.callMethod("GetSyncItemByServerClassName", New Object() {serverClassName})
             Return result
         Else
-            Return GetSingleObjectFromList(myDal.GetObjectByFieldName("ClientClassName", serverClassName))
+            Return GetSingleObjectFromList(myDal.GetObjectByFieldName("ServerClassName", serverClassName))
         End If
 
     End Function

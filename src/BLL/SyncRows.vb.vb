@@ -29,6 +29,7 @@ Public Class SyncRows
                 ' The item is found by matching tableName against ClientClassName. A new SyncItem
                 ' is built on this DAL's connection string so it reads the same database.
                 sr.SyncItemId = New SyncItem(myDal.connectionString).GetSyncItemByName(tableName).SyncItemId
+                Add(sr)
             Else
                 sr.OperateType = opType
                 sr.SyncTime = Now

@@ -12,7 +12,12 @@ Namespace BLL
 		Inherits BLLBase(Of TBMSurveryItemInfo, DAL.TBMSurveryItem)
 		'常用查询
 		Public Function GetItem(ByVal itemName As String) As TBMSurveryItemInfo
-
+			If LocalLogin = "1" Or LocalLogin = "2" Then
+				StationWo.setType(System.Type.GetType("StationDAL.BLL." & Me.GetType.Name))
+				Return StationWo.callMethod("GetItem", New Object() {itemName})
+			Else
+				Return GetSingleObjectFromList(myDal.GetObjectByFieldName("TBMSurveryItemName", itemName))
+			End If
 		End Function
 		'基本操作
 		Public Sub New()

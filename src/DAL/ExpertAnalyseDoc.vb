@@ -24,9 +24,9 @@ Public Class ExpertAnalyseDoc
 
     Public Function GetExpertDocByDocNum(ByVal mDocNum As String) As System.Collections.Generic.List(Of Model.ExpertAnalyseDocInfo) Implements IDAL.IExpertAnalyseDoc.GetExpertDocByDocNum
         Dim ds As DataSet
-        ' This table is filtered on FreshTime, not FreshType. Rows with FreshTime 2 or NULL are
+        ' This table is filtered on FreshType. Rows with FreshType 2 or NULL are
         ' left out.
-        Dim strSql As String = "SELECT  * FROM [ExpertAnalyseDoc] WHERE [DocNum]=@DocNum AND (FreshTime < 2 OR FreshTime >2)"
+        Dim strSql As String = "SELECT  * FROM [ExpertAnalyseDoc] WHERE [DocNum]=@DocNum AND (FreshType < 2 OR FreshType >2)"
 
         Dim para As SqlParameter() = {New SqlParameter("@DocNum", mDocNum)}
 

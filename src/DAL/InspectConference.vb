@@ -20,9 +20,9 @@ Public Class InspectConference
 #End Region
     Public Function GetInspectConferenceInfobyNum(ByVal conferenceNum As String) As System.Collections.Generic.List(Of Model.InspectConferenceInfo) Implements IDAL.IInspectConference.GetInspectConferenceInfobyNum
         Dim ds As DataSet
-        ' This table is filtered on FreshTime. Rows with FreshTime 2 or NULL are left out, and
+        ' This table is filtered on FreshType. Rows with FreshType 2 or NULL are left out, and
         ' several rows may share one ConferenceNum.
-        Dim strSql As String = "SELECT * FROM [InspectConference] WHERE [ConferenceNum]=@ConferenceNum AND (FreshTime < 2 OR FreshTime > 2)"
+        Dim strSql As String = "SELECT * FROM [InspectConference] WHERE [ConferenceNum]=@ConferenceNum AND (FreshType < 2 OR FreshType > 2)"
         Dim para As SqlParameter() = {New SqlParameter("@ConferenceNum", conferenceNum)}
         ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, strSql, para)
 

@@ -28,9 +28,9 @@ Public Class NewDiggingStatus
     Public Function GetNewDiggingStatusbyNum(ByVal NewDiggingStatusNum As String) As System.Collections.Generic.List(Of NewDiggingStatusInfo) Implements IDAL.INewDiggingStatus.GetNewDiggingStatusbyNum
         Dim sql, strsql As String
         sql = "SELECT * FROM [NewDiggingStatus] WHERE [nvchrNum]=@nvchrNum"
-        ' "< 2 OR > 2" keeps any FreshTime except 2. It also drops rows where FreshTime is NULL,
+        ' "< 2 OR > 2" keeps any FreshType except 2. It also drops rows where FreshType is NULL,
         ' because both comparisons are unknown for NULL.
-        strsql = sql + " AND (FreshTime < 2 OR FreshTime > 2)"
+        strsql = sql + " AND (FreshType < 2 OR FreshType > 2)"
         Dim parameters As SqlParameter() = New SqlParameter() {
         New SqlParameter("@nvchrNum", NewDiggingStatusNum)
         }

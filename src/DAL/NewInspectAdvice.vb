@@ -28,9 +28,9 @@ Public Class NewInspectAdvice
     Public Function GetNewInspectAdvicebyNum(ByVal NewInspectAdviceNum As String) As System.Collections.Generic.List(Of NewInspectAdviceInfo) Implements IDAL.INewInspectAdvice.GetNewInspectAdvicebyNum
         Dim sql, strsql As String
         sql = "SELECT * FROM [NewInspectAdvice] WHERE [nvchrNum]=@nvchrNum"
-        ' "< 2 OR >2" keeps any FreshTime except 2. Rows with a NULL FreshTime are dropped too,
+        ' "< 2 OR >2" keeps any FreshType except 2. Rows with a NULL FreshType are dropped too,
         ' because both tests are unknown.
-        strsql = sql + " AND (FreshTime < 2 OR FreshTime>2)"
+        strsql = sql + " AND (FreshType < 2 OR FreshType>2)"
         Dim parameters As SqlParameter() = New SqlParameter() {
         New SqlParameter("@nvchrNum", NewInspectAdviceNum)
         }

@@ -28,9 +28,9 @@ Public Class NewInspectDiary
     Public Function GetNewInspectDiarybyNum(ByVal NewInspectDiaryNum As String) As System.Collections.Generic.List(Of NewInspectDiaryInfo) Implements IDAL.INewInspectDiary.GetNewInspectDiarybyNum
         Dim sql, strsql As String
         sql = "SELECT * FROM [NewInspectDiary] WHERE [nvchrNum]=@nvchrNum"
-        ' "< 2 OR > 2" keeps any FreshTime except 2. It also leaves out rows whose FreshTime is
+        ' "< 2 OR > 2" keeps any FreshType except 2. It also leaves out rows whose FreshType is
         ' NULL, since neither test holds.
-        strsql = sql + " AND (FreshTime < 2 OR FreshTime > 2)"
+        strsql = sql + " AND (FreshType < 2 OR FreshType > 2)"
         Dim parameters As SqlParameter() = New SqlParameter() {
         New SqlParameter("@nvchrNum", NewInspectDiaryNum)
         }

@@ -28,9 +28,9 @@ Public Class NewInspectNotion
     Public Function GetNewInspectNotionbyNum(ByVal NewInspectNotionNum As String) As System.Collections.Generic.List(Of NewInspectNotionInfo) Implements IDAL.INewInspectNotion.GetNewInspectNotionbyNum
         Dim sql, strsql As String
         sql = "SELECT * FROM [NewInspectNotion] WHERE [nvchrNum]=@nvchrNum"
-        ' "< 2 OR > 2" keeps any FreshTime except 2. NULL FreshTime rows are excluded as well,
+        ' "< 2 OR > 2" keeps any FreshType except 2. NULL FreshType rows are excluded as well,
         ' because both comparisons are unknown.
-        strsql = sql + " AND (FreshTime < 2 OR FreshTime > 2)"
+        strsql = sql + " AND (FreshType < 2 OR FreshType > 2)"
         Dim parameters As SqlParameter() = New SqlParameter() {
         New SqlParameter("@nvchrNum", NewInspectNotionNum)
         }

@@ -28,9 +28,9 @@ Public Class NewInspectStaggeredSummary
     Public Function GetNewInspectStaggeredSummarybyNum(ByVal NewInspectStaggeredSummaryNum As String) As System.Collections.Generic.List(Of NewInspectStaggeredSummaryInfo) Implements IDAL.INewInspectStaggeredSummary.GetNewInspectStaggeredSummarybyNum
         Dim sql, strsql As String
         sql = "SELECT * FROM [NewInspectStaggeredSummary] WHERE [nvchrNum]=@nvchrNum"
-        ' "< 2 OR > 2" keeps any FreshTime value except 2. It also excludes rows where FreshTime
+        ' "< 2 OR > 2" keeps any FreshType value except 2. It also excludes rows where FreshType
         ' is NULL, because SQL treats both comparisons as unknown.
-        strsql = sql + " AND (FreshTime < 2 OR FreshTime > 2)"
+        strsql = sql + " AND (FreshType < 2 OR FreshType > 2)"
         Dim parameters As SqlParameter() = New SqlParameter() {
         New SqlParameter("@nvchrNum", NewInspectStaggeredSummaryNum)
         }

@@ -28,9 +28,9 @@ Public Class NewInspectSumupReport
     Public Function GetNewInspectSumupReportbyNum(ByVal NewInspectSumupReportNum As String) As System.Collections.Generic.List(Of NewInspectSumupReportInfo) Implements IDAL.INewInspectSumupReport.GetNewInspectSumupReportbyNum
         Dim sql, strsql As String
         sql = "SELECT * FROM [NewInspectSumupReport] WHERE [nvchrNum]=@nvchrNum"
-        ' "< 2 OR > 2" keeps any FreshTime except 2. NULL FreshTime rows are excluded too, because
+        ' "< 2 OR > 2" keeps any FreshType except 2. NULL FreshType rows are excluded too, because
         ' both comparisons are unknown for NULL.
-        strsql = sql + " AND (FreshTime < 2 OR FreshTime > 2)"
+        strsql = sql + " AND (FreshType < 2 OR FreshType > 2)"
         Dim parameters As SqlParameter() = New SqlParameter() {
         New SqlParameter("@nvchrNum", NewInspectSumupReportNum)
         }

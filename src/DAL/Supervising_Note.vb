@@ -55,7 +55,7 @@ Public Class Supervising_Note
         End If
 
         ' SQL Server only accepts a parameter in TOP when it is wrapped in parentheses.
-        Dim sqlStr As String = "SELECT TOP (@dataCount) * FROM [Supervising_Note] ORDER BY dataCount DESC"
+        Dim sqlStr As String = "SELECT TOP (@dataCount) * FROM [Supervising_Note] ORDER BY StartTime DESC"
         Dim paras As SqlClient.SqlParameter() = New SqlClient.SqlParameter() {New SqlClient.SqlParameter("@dataCount", dataCount)}
         Dim ds As DataSet = SoilNET.Framework.Helper.SqlHelper.ExecuteDataset(connectionString, CommandType.Text, sqlStr, paras)
         Return ConvertTableToObject(ds.Tables(0))

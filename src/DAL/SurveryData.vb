@@ -159,7 +159,7 @@ Namespace DAL
             Dim strSql As String
             strSql = "Select Distinct Top {0} b.SurveryTime "
             strSql &= " From dbo.SurveryData As a, dbo.SurveryTime As b "
-            strSql &= " Where b.SurveryTime Between @startTime And @endTime"
+            strSql &= " Where a.SurveryTimeID = b.SurveryTimeID And b.SurveryTime Between @startTime And @endTime"
             strSql &= " And a.FreshType <> 2"
             strSql &= " Order by b.SurveryTime Desc"
 
@@ -433,8 +433,8 @@ Namespace DAL
         Public Function GetPreData(ByVal pointID As System.Guid, ByVal time As String) As System.Collections.Generic.List(Of Model.SurveryDataInfo) Implements IDAL.ISurveryData.GetPreData
             Dim strSql As String
             strSql = "Select Top 1 a.* From dbo.SurveryData As a,dbo.SurveryTime As b "
-            strSql &= " Where a.SurveryPointID = @pointID And b.SurveryTime < @time"
-            strSql &= " Order by b.SurveryTime"
+            strSql &= " Where a.SurveryTimeID = b.SurveryTimeID And a.SurveryPointID = @pointID And b.SurveryTime < @time"
+            strSql &= " Order by b.SurveryTime Desc"
             Dim p() As SqlParameter = {New SqlParameter("@pointID", pointID), New SqlParameter("@time", If(time, ""))}
             Dim ds As Data.DataSet = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, strSql, p)
             Return ConvertTableToObject(ds.Tables(0))
@@ -466,7 +466,7 @@ Namespace DAL
             strSql &= "  WHERE(a.SurveryPointID = b.SurveryPointID)"
             strSql &= " AND a.SurveryTimeID = @time"
             strSql &= " AND (b.FreshType < 2 OR b.FreshType > 2) AND (a.FreshType < 2 OR a.FreshType > 2)"
-            Dim ps() As SqlParameter = {New SqlParameter("@time", Time)}
+            Dim ps() As SqlParameter = {New SqlParameter("@time", Time.SurveryTimeID)}
             Dim ds As DataSet = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, strSql, ps)
             Dim dic As New Dictionary(Of String, String)
 
@@ -613,9 +613,9 @@ Namespace DAL
         Public Function GetProjectALLPointAndData(ByVal locatItem As Model.LocateSurveryItemInfo, ByVal timeID As System.Guid) As System.Data.DataTable Implements IDAL.ISurveryData.GetProjectALLPointAndData
             Dim strSql As String
             strSql = " SELECT p.SurveryPointName, c.SurveryPointDecimalValue, p.SurveryPointZ, p.SurveryPointID  FROM"
-            strSql &= " (SELECT Point.* FROM dbo.SurveryPoint AS Point , SurveryGroup AS G WHERE Point.SurveryGroup = G.SurveryGroup AND G.LocateSurveryItem = @LocateSurveryItem AND Point.FreshType < 2 OR Point.FreshType > 2) AS  p "
+            strSql &= " (SELECT Point.* FROM dbo.SurveryPoint AS Point , SurveryGroup AS G WHERE Point.SurveryGroup = G.SurveryGroup AND G.LocateSurveryItem = @LocateSurveryItem AND (Point.FreshType < 2 OR Point.FreshType > 2)) AS  p "
             strSql &= "LEFT JOIN"
-            strSql &= " (SELECT * FROM viw_SurveryData WHERE LocateSurveryItem = @LocateSurveryItem AND SurveryTimeID=@SurveryTimeID AND FreshType < 2 OR FreshType > 2 ) AS c"
+            strSql &= " (SELECT * FROM viw_SurveryData WHERE LocateSurveryItem = @LocateSurveryItem AND SurveryTimeID=@SurveryTimeID AND (FreshType < 2 OR FreshType > 2) ) AS c"
             strSql &= " ON p.SurveryPointID = c.SurveryPointID  ORDER BY p.SurveryPointName"
             Dim p() As SqlParameter = {New SqlParameter("@LocateSurveryItem", locatItem.LocateSurveryItem), New SqlParameter("@SurveryTimeID", timeID)}
             Dim ds As DataSet = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, strSql, p)

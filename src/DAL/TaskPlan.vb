@@ -57,7 +57,7 @@ Public Class TaskPlan
         Else
             ' The count is formatted straight into TOP, so 20 gives "Select Top 20 * From
             ' [TaskPlan]".
-            Dim sql As String = String.Format("Select Top {0} * From [TaskPlan] Order by dataCount Desc", dataCount)
+            Dim sql As String = String.Format("Select Top {0} * From [TaskPlan] Order by StartTime Desc", dataCount)
             Dim dataset As DataSet = SqlHelper.ExecuteDataset(connectionString, CommandType.Text, sql)
             Return Me.ConvertTableToObject(dataset.Tables(0))
         End If
