@@ -296,7 +296,7 @@ Friend Module SqlText
         Dim identity As String = Nothing
         Dim cols As New List(Of String)
         Dim constraints As New List(Of List(Of Tok))
-        Dim tbl = Join(Flat(t).Take(Flat(t).FindIndex(Function(x) x.Kind = "p"c AndAlso x.Text = "(")).Skip(2))
+        Dim tbl = Join(ft.Take(p).Skip(2))
         Dim bare = tbl.Replace("[", "").Replace("]", "").Replace(" ", "")
         Dim triggers As New List(Of String)
         For Each it In parts
