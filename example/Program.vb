@@ -23,18 +23,19 @@ Module Program
         End If
     End Sub
 
+    ''' <summary>Keys are made here: a remote Add sends back only SurveryTimeID and ID.</summary>
     Private Sub Run(bll As SharedBLL, mode As String)
-        Dim site As New SurveryLocateInfo With {.SurveryLocateName = "Example site " & mode}
+        Dim site As New SurveryLocateInfo With {.SurveryLocateID = Guid.NewGuid(), .SurveryLocateName = "Example site " & mode}
         bll.SurveryLocate.Add(site)
-        Dim item As New LocateSurveryItemInfo With {.SurveryLocateID = site.SurveryLocateID, .DetailledName = "Settlement " & mode}
+        Dim item As New LocateSurveryItemInfo With {.LocateSurveryItem = Guid.NewGuid(), .SurveryLocateID = site.SurveryLocateID, .DetailledName = "Settlement " & mode}
         bll.LocateSurveryItem.Add(item)
-        Dim group As New SurveryGroupInfo With {.LocateSurveryItem = item.LocateSurveryItem, .SurveryGroupName = "G1"}
+        Dim group As New SurveryGroupInfo With {.SurveryGroup = Guid.NewGuid(), .LocateSurveryItem = item.LocateSurveryItem, .SurveryGroupName = "G1"}
         bll.SurveryGroup.Add(group)
-        Dim point As New SurveryPointInfo With {.SurveryGroup = group.SurveryGroup, .SurveryPointName = "P1", .SurveryPointZ = 12.5}
+        Dim point As New SurveryPointInfo With {.SurveryPointID = Guid.NewGuid(), .SurveryGroup = group.SurveryGroup, .SurveryPointName = "P1", .SurveryPointZ = 12.5}
         bll.SurveryPoint.Add(point)
-        Dim time As New SurveryTimeInfo With {.SurveryTime = New DateTime(2024, 3, 15, 9, 30, 0)}
+        Dim time As New SurveryTimeInfo With {.SurveryTimeID = Guid.NewGuid(), .SurveryTime = New DateTime(2024, 3, 15, 9, 30, 0)}
         bll.SurveryTime.Add(time)
-        Dim reading As New SurveryDataInfo With {.SurveryPointID = point.SurveryPointID, .SurveryTimeID = time.SurveryTimeID, .SurveryPointDecimalValue = -3.25}
+        Dim reading As New SurveryDataInfo With {.SurveryDataID = Guid.NewGuid(), .SurveryPointID = point.SurveryPointID, .SurveryTimeID = time.SurveryTimeID, .SurveryPointDecimalValue = -3.25}
         bll.SurveryData.Add(reading)
 
         Console.WriteLine("Read back " & mode & ":")
