@@ -19,7 +19,32 @@ Public Class StationFixture
         Bll = New SharedBLL(ConnectionString)
     End Sub
 
+    Private _service As Process
+    Private _servicePort As Integer
+
+    ''' <summary>
+    ''' Starts the data service stand-in on first use, as its own process (SharedBLL's login settings are
+    ''' Shared, so the client and the service cannot share one): user admin, password secret, WapUrl
+    ''' "WapUrl", site "site1" on this database. Returns its host:port for SharedBLL.IP.
+    ''' </summary>
+    Public Function DataServiceAddress() As String
+        If _service Is Nothing Then
+            Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            probe.Start()
+            _servicePort = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
+            probe.Stop()
+            Dim start As New ProcessStartInfo("dotnet") With {.RedirectStandardOutput = True, .UseShellExecute = False}
+            For Each arg In {IO.Path.Combine(AppContext.BaseDirectory, "DataService.dll"), _servicePort.ToString(), "WapUrl", "admin", "secret", "site1=" & ConnectionString}
+                start.ArgumentList.Add(arg)
+            Next
+            _service = Process.Start(start)
+            _service.StandardOutput.ReadLine()
+        End If
+        Return "127.0.0.1:" & _servicePort
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
+        If _service IsNot Nothing Then _service.Kill()
         _server.Stop()
         SqlClient.SqlConnection.ClearAllPools()
         IO.File.Delete(DatabaseFile)
