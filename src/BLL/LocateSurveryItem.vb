@@ -124,9 +124,8 @@ Public Class LocateSurveryItem
             Return localObj
         End If
 
-        ' Locally station, db_ip and db_wapurl are not used; locateID goes to the lookup by
-        ' locate-survey item.
-        Return myDal.GetBasicLocateSureryItemByLocateSurveryItem(locateID)
+        ' Locally station, db_ip and db_wapurl are not used.
+        Return myDal.GetBasicLocateSureryItemBySurveryLocateID(locateID)
     End Function
 
     ''' <summary>

@@ -59,9 +59,7 @@ Public Class SurveryTime
             Dim returnValue As List(Of Model.SurveryTimeInfo) = obj
             Return returnValue
         Else
-            ' Locally this runs the same DAL query as GetGroupHasDataSurveryTimeList, while the
-            ' remote branch calls its own server method.
-            Return myDal.GetGroupHasDataSurveryTimeList(groupID)
+            Return myDal.GetHasDataSurveryTimeListByGroup(groupID)
         End If
     End Function
     Public Function GetSurveryItemHasDataSurveryTimeList(ByVal itemID As Guid) As List(Of Model.SurveryTimeInfo)

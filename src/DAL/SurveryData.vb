@@ -891,9 +891,9 @@ Namespace DAL
                 cmd.CommandTimeout = timeout
 
                 cmd.CommandText = cmdTxt
-                ' Only 1 selects plain text. Every other value runs cmdTxt as a stored procedure
+                ' Only 0 selects plain text. Every other value runs cmdTxt as a stored procedure
                 ' name.
-                If type = 1 Then
+                If type = 0 Then
                     cmd.CommandType = CommandType.Text
                 Else
                     cmd.CommandType = CommandType.StoredProcedure

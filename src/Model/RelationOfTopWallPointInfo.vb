@@ -73,10 +73,7 @@ Public Class RelationOfTopWallPointInfo
         End Set
     End Property
 
-    ''' <summary>
-    ''' bigint column held as Int32, so values above 2147483647 cannot pass through this property.
-    ''' </summary>
-    Private m_freshTime As Int32
+    Private m_freshTime As Int64
 
     ''' <summary>
     ''' 刷新时间
@@ -85,11 +82,11 @@ Public Class RelationOfTopWallPointInfo
     ''' <returns></returns>
     ''' <remarks></remarks>
     <DatabaseField("freshTime", 8, "bigint")> _
-    Public Property freshTime() As Int32
+    Public Property freshTime() As Int64
         Get
             Return m_freshTime
         End Get
-        Set(ByVal value As Int32)
+        Set(ByVal value As Int64)
             m_freshTime = value
         End Set
     End Property
