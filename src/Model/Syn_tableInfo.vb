@@ -27,48 +27,48 @@ Namespace Model
         Private m_TableName As String
 
         <DatabaseField("ServerTime", Length:=8, Type:="bigint", IsPK:=False, IsIdentity:=False)> _
-        Public Property ServerTime() As Int32
+        Public Property ServerTime() As Int64
             Get
                 Return m_ServerTime
             End Get
-            Set(ByVal value As Int32)
+            Set(ByVal value As Int64)
                 m_ServerTime = value
             End Set
         End Property
-        Private m_ServerTime As Int32
+        Private m_ServerTime As Int64
 
         <DatabaseField("ReceiveServerTime", Length:=8, Type:="bigint", IsPK:=False, IsIdentity:=False)> _
-        Public Property ReceiveServerTime() As Int32
+        Public Property ReceiveServerTime() As Int64
             Get
                 Return m_ReceiveServerTime
             End Get
-            Set(ByVal value As Int32)
+            Set(ByVal value As Int64)
                 m_ReceiveServerTime = value
             End Set
         End Property
-        Private m_ReceiveServerTime As Int32
+        Private m_ReceiveServerTime As Int64
 
         <DatabaseField("LocalTime", Length:=8, Type:="bigint", IsPK:=False, IsIdentity:=False)> _
-        Public Property LocalTime() As Int32
+        Public Property LocalTime() As Int64
             Get
                 Return m_LocalTime
             End Get
-            Set(ByVal value As Int32)
+            Set(ByVal value As Int64)
                 m_LocalTime = value
             End Set
         End Property
-        Private m_LocalTime As Int32
+        Private m_LocalTime As Int64
 
         <DatabaseField("SendLocalTime", Length:=8, Type:="bigint", IsPK:=False, IsIdentity:=False)> _
-        Public Property SendLocalTime() As Int32
+        Public Property SendLocalTime() As Int64
             Get
                 Return m_SendLocalTime
             End Get
-            Set(ByVal value As Int32)
+            Set(ByVal value As Int64)
                 m_SendLocalTime = value
             End Set
         End Property
-        Private m_SendLocalTime As Int32
+        Private m_SendLocalTime As Int64
 
         ''' <summary>
         ''' SynType and SynOrder are smallint columns held as Int32. A value must lie within -32768

@@ -98,4 +98,25 @@ Public Class CoreTests
         Assert.IsType(Of Integer)(typed("SurveryCount"))
     End Sub
 
+    <Fact>
+    Public Sub J2_J3_EveryTableTakesARowAndGivesItBack()
+        Dim tables = GetType(SharedBLL).GetFields().Where(Function(fld) Not fld.IsStatic).Select(Function(fld) fld.GetValue(F.Bll)).Concat({SharedBLL.Syn_table})
+        For Each table In tables
+            Dim bllType = table.GetType()
+            While Not bllType.IsGenericType
+                bllType = bllType.BaseType
+            End While
+            Dim model = bllType.GetGenericArguments()(0)
+            Dim row = Activator.CreateInstance(model)
+            For Each p In model.GetProperties().Where(Function(x) x.CanWrite)
+                If p.PropertyType Is GetType(String) Then p.SetValue(row, "every table")
+                If p.PropertyType Is GetType(Guid) Then p.SetValue(row, Guid.NewGuid())
+                If p.PropertyType Is GetType(DateTime) Then p.SetValue(row, New DateTime(2024, 1, 2))
+            Next
+            CallByName(table, "Add", CallType.Method, row)
+            Dim back As IList = CallByName(table, "GetAllObjects", CallType.Method)
+            Assert.True(back.Count > 0, model.Name & " gives no row back")
+        Next
+    End Sub
+
 End Class
