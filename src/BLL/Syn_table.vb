@@ -119,7 +119,7 @@ Namespace BLL
 
             For i As Integer = 0 To client.Tables(0).Rows.Count - 1
 
-                If client.Tables(0).Rows(i)(1).ToString() = serv.Tables(0).Rows(i)(1).ToString() Then
+                If i < serv.Tables(0).Rows.Count AndAlso client.Tables(0).Rows(i)(1).ToString() = serv.Tables(0).Rows(i)(1).ToString() Then
                     ' Only a strictly smaller client value asks for a sync. Equal values do not.
                     If CLng(client.Tables(0).Rows(i)(0).ToString()) < CLng(serv.Tables(0).Rows(i)(0).ToString()) Then
 
