@@ -20,40 +20,35 @@ Namespace Helper
             Return cmd
         End Function
 
-        Public Shared Function ExecuteDataset(connectionString As String, type As CommandType, sql As String, ParamArray parameters() As SqlParameter) As DataSet
+        ''' <summary>Runs work on a command over a new open connection, then frees its parameters for reuse.</summary>
+        Private Shared Function Run(Of R)(connectionString As String, type As CommandType, sql As String, parameters() As SqlParameter, work As Func(Of SqlCommand, R)) As R
             Using conn As New SqlConnection(connectionString)
                 conn.Open()
                 Using cmd = NewCommand(conn, type, sql, parameters)
-                    Dim ds As New DataSet()
-                    Using da As New SqlDataAdapter(cmd)
-                        da.Fill(ds)
-                    End Using
+                    Dim result = work(cmd)
                     cmd.Parameters.Clear()
-                    Return ds
+                    Return result
                 End Using
             End Using
+        End Function
+
+        Public Shared Function ExecuteDataset(connectionString As String, type As CommandType, sql As String, ParamArray parameters() As SqlParameter) As DataSet
+            Return Run(connectionString, type, sql, parameters,
+                       Function(cmd)
+                           Dim ds As New DataSet()
+                           Using da As New SqlDataAdapter(cmd)
+                               da.Fill(ds)
+                           End Using
+                           Return ds
+                       End Function)
         End Function
 
         Public Shared Function ExecuteNonQuery(connectionString As String, type As CommandType, sql As String, ParamArray parameters() As SqlParameter) As Integer
-            Using conn As New SqlConnection(connectionString)
-                conn.Open()
-                Using cmd = NewCommand(conn, type, sql, parameters)
-                    Dim n = cmd.ExecuteNonQuery()
-                    cmd.Parameters.Clear()
-                    Return n
-                End Using
-            End Using
+            Return Run(connectionString, type, sql, parameters, Function(cmd) cmd.ExecuteNonQuery())
         End Function
 
         Public Shared Function ExecuteScalar(connectionString As String, type As CommandType, sql As String, ParamArray parameters() As SqlParameter) As Object
-            Using conn As New SqlConnection(connectionString)
-                conn.Open()
-                Using cmd = NewCommand(conn, type, sql, parameters)
-                    Dim v = cmd.ExecuteScalar()
-                    cmd.Parameters.Clear()
-                    Return v
-                End Using
-            End Using
+            Return Run(connectionString, type, sql, parameters, Function(cmd) cmd.ExecuteScalar())
         End Function
 
         ''' <summary>The reader closes its connection when it is closed.</summary>
