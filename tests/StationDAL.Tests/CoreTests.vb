@@ -96,6 +96,21 @@ Public Class CoreTests
         Assert.IsType(Of DateTime)(typed("SurveryTime"))
         Assert.IsType(Of Guid)(typed("SurveryTimeID"))
         Assert.IsType(Of Integer)(typed("SurveryCount"))
+
+        Dim item As New Tunnel_ItemInfo With {.SurveryItemName = "typed item", .Unit = "mm", .UpperLimitAlertValue = 0.1 + 0.2}
+        F.Bll.tunnel_Item.Add(item)
+        Dim itemBack = F.Bll.tunnel_Item.GetObjectByID(item.SurveryItemID)
+        Assert.Equal(0.1 + 0.2, itemBack.UpperLimitAlertValue)
+        Assert.Equal("mm", itemBack.Unit.TrimEnd())
+
+        Dim dig As New MineDigInfo With {.HandMessage = "手工", .BlockID = 3}
+        F.Bll.MineDig.Add(dig)
+        Assert.Equal("手工", F.Bll.MineDig.GetObjectByID(dig.MineDigID).HandMessage.TrimEnd())
+
+        F.Bll.CurveColor.Add(New CurveColorInfo With {.CurveColorName = "typed sync"})
+        Dim sync = SharedBLL.Syn_table.GetObjectByCondition("TableName=@t", {New SqlParameter("@t", "CurveColor")}).Single()
+        Assert.True(sync.LocalTime > Integer.MaxValue)
+        Assert.Equal(0, sync.SynType)
     End Sub
 
     <Fact>
