@@ -55,9 +55,12 @@ Namespace SQLServerDAL
             Return String.Join(", ", From f In _fields Where Not f.Value.IsComplexField Select "[" & f.Value.Name & "]")
         End Function
 
+        Private Shared Function WhereClause(condition As String) As String
+            Return " WHERE " & If(String.IsNullOrWhiteSpace(condition), NotDeleted, "(" & condition & ") AND " & NotDeleted)
+        End Function
+
         Private Function SelectSql(simple As Boolean, count As Integer, condition As String, order As String) As String
-            Dim sql = "SELECT " & If(count > 0, "TOP " & count & " ", "") & Columns(simple) & " FROM [" & _table & "] WHERE "
-            sql &= If(String.IsNullOrWhiteSpace(condition), NotDeleted, "(" & condition & ") AND " & NotDeleted)
+            Dim sql = "SELECT " & If(count > 0, "TOP " & count & " ", "") & Columns(simple) & " FROM [" & _table & "]" & WhereClause(condition)
             If Not String.IsNullOrWhiteSpace(order) Then sql &= " ORDER BY " & order
             Return sql
         End Function
@@ -216,7 +219,7 @@ Namespace SQLServerDAL
         End Function
 
         Public Function SelectCount(condition As String, parameters() As SqlParameter) As Integer Implements IDAL.IDatabase(Of T).SelectCount
-            Dim sql = "SELECT COUNT(*) FROM [" & _table & "] WHERE " & If(String.IsNullOrWhiteSpace(condition), NotDeleted, "(" & condition & ") AND " & NotDeleted)
+            Dim sql = "SELECT COUNT(*) FROM [" & _table & "]" & WhereClause(condition)
             Return CInt(Helper.SqlHelper.ExecuteScalar(ConnectionString, CommandType.Text, sql, parameters))
         End Function
 

@@ -34,6 +34,10 @@ Namespace Utility
             Return WsHelper.DeserializeObjectOfBytes(TryCast(bytes, Byte()))
         End Function
 
+        Private Shared Function ParameterBytes(parameters() As SqlParameter) As Byte()
+            Return WsHelper.SerializeObjectToBytes(WsHelper.ConvertSqlParameterToWsKeyValue(parameters))
+        End Function
+
         Public Function login(userName As String, pwd As String) As Boolean
             _session = CStr(Post("login", Nothing, New Object() {userName, pwd}))
             Return True
@@ -49,20 +53,20 @@ Namespace Utility
         End Function
 
         Public Function GetObjectByCondition(condition As String, parameters() As SqlParameter) As Object
-            Return callMethod("GetObjectByCondition", New Object() {condition, WsHelper.SerializeObjectToBytes(WsHelper.ConvertSqlParameterToWsKeyValue(parameters))})
+            Return callMethod("GetObjectByCondition", New Object() {condition, ParameterBytes(parameters)})
         End Function
 
         Public Function GetObjectByCondition(condition As String, parameters() As SqlParameter, order As String) As Object
-            Return callMethod("GetObjectByCondition", New Object() {condition, WsHelper.SerializeObjectToBytes(WsHelper.ConvertSqlParameterToWsKeyValue(parameters)), order})
+            Return callMethod("GetObjectByCondition", New Object() {condition, ParameterBytes(parameters), order})
         End Function
 
         Public Function GetSimpleObjectByCondition(condition As String, parameters() As SqlParameter, order As String) As Object
-            Return callMethod("GetSimpleObjectByCondition", New Object() {condition, WsHelper.SerializeObjectToBytes(WsHelper.ConvertSqlParameterToWsKeyValue(parameters)), order})
+            Return callMethod("GetSimpleObjectByCondition", New Object() {condition, ParameterBytes(parameters), order})
         End Function
 
         ''' <summary>Runs the SQL statements on the named site; the answer is a DataSet.</summary>
         Public Function ExeSpecialFunc_zip(mode As Integer, site As String, sql() As String, parameters() As SqlParameter, extra As Object) As DataSet
-            Dim kv = WsHelper.SerializeObjectToBytes(WsHelper.ConvertSqlParameterToWsKeyValue(parameters))
+            Dim kv = ParameterBytes(parameters)
             Dim saved = siteDatabase
             siteDatabase = site
             Try
