@@ -1,12 +1,20 @@
-Imports StationDAL.BLL
-
-''' <summary>J1: SharedBLL builds one table object per table, each pointing back at it.</summary>
+''' <summary>
+''' J1: SharedBLL builds one table object per table, each pointing back at it. Built on the fixture's
+''' connection string, since the new SharedBLL also replaces the Shared Syn_table that other tests use.
+''' </summary>
+<Collection("Station")>
 Public Class InfrastructureTests
+
+    Private ReadOnly F As StationFixture
+
+    Public Sub New(fixture As StationFixture)
+        F = fixture
+    End Sub
 
     <Fact>
     Public Sub SharedBLL_BuildsEveryTableObjectOnTheConnectionString()
-        Dim bll As New SharedBLL("Data Source=127.0.0.1,1;Encrypt=False")
-        For Each field In GetType(SharedBLL).GetFields().Where(Function(f) Not f.IsStatic)
+        Dim bll As New SharedBLL(F.ConnectionString)
+        For Each field In GetType(SharedBLL).GetFields().Where(Function(fld) Not fld.IsStatic)
             Dim table = field.GetValue(bll)
             Assert.True(table IsNot Nothing, field.Name & " is not built")
             Dim instance = table.GetType().GetProperty("BLLInstance")
