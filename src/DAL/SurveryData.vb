@@ -472,9 +472,8 @@ Namespace DAL
 
             For Each vRow As DataRow In ds.Tables(0).Rows
                 If (Not dic.ContainsKey(vRow(0).ToString)) Then
-                    ' The stored text is the point name followed by a carriage return and the time
-                    ' label. The reading column read by the query is not placed in the dictionary.
-                    dic.Add(vRow(0).ToString, vRow(0).ToString & vbCr & "量测时间：[" & Time.SurveryTime & "]")
+                    ' The stored text is the reading followed by a carriage return and the time label.
+                    dic.Add(vRow(0).ToString, vRow(1).ToString & vbCr & "量测时间：[" & Time.SurveryTime & "]")
                 End If
             Next
 

@@ -106,15 +106,22 @@ Namespace SQLServerDAL
             Return New SqlParameter("@" & f.Key.Name, ValueOf(obj, f))
         End Function
 
-        ''' <summary>Inserts every mapped column but an identity; an empty Guid key gets a new Guid first.</summary>
+        ''' <summary>Inserts every mapped column but an identity, whose new value is read back onto obj;
+        ''' an empty Guid key gets a new Guid first.</summary>
         Public Overridable Sub Add(obj As T) Implements IDAL.IDatabase(Of T).Add
             If _pk.Key IsNot Nothing AndAlso _pk.Key.PropertyType Is GetType(Guid) AndAlso CType(_pk.Key.GetValue(obj), Guid) = Guid.Empty Then
                 _pk.Key.SetValue(obj, Guid.NewGuid())
             End If
             Dim cols = (From f In _fields Where Not f.Value.IsIdentity).ToList()
+            Dim identity = _fields.FirstOrDefault(Function(f) f.Value.IsIdentity)
             Dim sql = "INSERT INTO [" & _table & "] (" & String.Join(", ", cols.Select(Function(f) "[" & f.Value.Name & "]")) & _
                 ") VALUES (" & String.Join(", ", cols.Select(Function(f) "@" & f.Key.Name)) & ")"
-            Helper.SqlHelper.ExecuteNonQuery(ConnectionString, CommandType.Text, sql, cols.Select(Function(f) Parameter(obj, f)).ToArray())
+            If identity.Key Is Nothing Then
+                Helper.SqlHelper.ExecuteNonQuery(ConnectionString, CommandType.Text, sql, cols.Select(Function(f) Parameter(obj, f)).ToArray())
+            Else
+                Dim id = Helper.SqlHelper.ExecuteScalar(ConnectionString, CommandType.Text, sql & "; SELECT SCOPE_IDENTITY()", cols.Select(Function(f) Parameter(obj, f)).ToArray())
+                identity.Key.SetValue(obj, ToPropertyType(id, identity.Key.PropertyType))
+            End If
         End Sub
 
         Public Overridable Sub Update(obj As T) Implements IDAL.IDatabase(Of T).Update

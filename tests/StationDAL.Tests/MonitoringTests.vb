@@ -362,7 +362,9 @@ Public Class MonitoringTests
         ' The time goes in by its id; each point read at that time gets its label.
         Dim atT1 = bll.GetALLPointAndValueByTime(t1)
         Assert.Equal({"MT18c a", "MT18c lone"}, atT1.Keys.OrderBy(Function(k) k))
-        Assert.Contains(t1.SurveryTime.ToString(), atT1("MT18c a"))
+        Dim label = atT1("MT18c a").Split(vbCr)
+        Assert.Equal(3.0, CDbl(label(0)))
+        Assert.Equal("量测时间：[" & t1.SurveryTime & "]", label(1))
         Assert.Empty(bll.GetALLPointAndValueByTime(New SurveryTimeInfo With {.SurveryTimeID = Guid.NewGuid()}))
     End Sub
 

@@ -267,6 +267,10 @@ Public Class SyncAndRecordsTests
         Dim first = Guid.NewGuid(), second = Guid.NewGuid()
         F.Bll.SyncRows.AddSyncRow(first, "J11Table", 0)
         F.Bll.SyncRows.AddSyncRow(second, "J11Table", 0)
+        ' Added through BLLBase, the journal row is stamped like any other row: its identity key comes back to it.
+        Dim stamped = Row("SELECT FreshType, FreshTime FROM SyncRows WHERE PKValue='" & second.ToString() & "'")
+        Assert.Equal(0, CInt(stamped("FreshType")))
+        Assert.False(IsDBNull(stamped("FreshTime")))
         F.Bll.SyncRows.AddSyncRow(first, "J11Table", 1)
 
         Assert.Equal(1, F.Bll.SyncRows.GetSyncRowByPKValue(first).OperateType)
