@@ -11,6 +11,7 @@ Namespace SQLServerDAL
         Private ReadOnly _table As String
         Private ReadOnly _fields As New List(Of KeyValuePair(Of PropertyInfo, DatabaseFieldAttribute))
         Private ReadOnly _pk As KeyValuePair(Of PropertyInfo, DatabaseFieldAttribute)
+        Private ReadOnly _identity As KeyValuePair(Of PropertyInfo, DatabaseFieldAttribute)
 
         Public Property ConnectionString As String Implements IDAL.IDatabase(Of T).ConnectionString
 
@@ -24,6 +25,7 @@ Namespace SQLServerDAL
                 Dim pair = New KeyValuePair(Of PropertyInfo, DatabaseFieldAttribute)(prop, field)
                 _fields.Add(pair)
                 If field.IsPK AndAlso _pk.Key Is Nothing Then _pk = pair
+                If field.IsIdentity AndAlso _identity.Key Is Nothing Then _identity = pair
             Next
         End Sub
 
@@ -113,14 +115,14 @@ Namespace SQLServerDAL
                 _pk.Key.SetValue(obj, Guid.NewGuid())
             End If
             Dim cols = (From f In _fields Where Not f.Value.IsIdentity).ToList()
-            Dim identity = _fields.FirstOrDefault(Function(f) f.Value.IsIdentity)
             Dim sql = "INSERT INTO [" & _table & "] (" & String.Join(", ", cols.Select(Function(f) "[" & f.Value.Name & "]")) & _
                 ") VALUES (" & String.Join(", ", cols.Select(Function(f) "@" & f.Key.Name)) & ")"
-            If identity.Key Is Nothing Then
-                Helper.SqlHelper.ExecuteNonQuery(ConnectionString, CommandType.Text, sql, cols.Select(Function(f) Parameter(obj, f)).ToArray())
+            Dim ps = cols.Select(Function(f) Parameter(obj, f)).ToArray()
+            If _identity.Key Is Nothing Then
+                Helper.SqlHelper.ExecuteNonQuery(ConnectionString, CommandType.Text, sql, ps)
             Else
-                Dim id = Helper.SqlHelper.ExecuteScalar(ConnectionString, CommandType.Text, sql & "; SELECT SCOPE_IDENTITY()", cols.Select(Function(f) Parameter(obj, f)).ToArray())
-                identity.Key.SetValue(obj, ToPropertyType(id, identity.Key.PropertyType))
+                Dim id = Helper.SqlHelper.ExecuteScalar(ConnectionString, CommandType.Text, sql & "; SELECT SCOPE_IDENTITY()", ps)
+                _identity.Key.SetValue(obj, ToPropertyType(id, _identity.Key.PropertyType))
             End If
         End Sub
 
