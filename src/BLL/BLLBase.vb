@@ -216,7 +216,7 @@ Namespace BLL
         Public Function GetTicks() As Int64
             Dim strticks As String = Now.ToString("yyMMddHHmmssfff")
             Dim the_ticks As Int64 = CLng(strticks)
-            If (the_ticks = flagTicks) Then
+            If (the_ticks <= ticks) Then
                 ticks = ticks + 1
             Else
                 flagTicks = the_ticks

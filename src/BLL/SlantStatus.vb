@@ -43,7 +43,7 @@ Namespace BLL
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
                 Dim result As Object = SharedBLL.StationWo.callMethod("ExpandProperty", obj)
-                Return obj
+                Return result
             Else
                 ' The related lookups are built with this instance's connection string, so the
                 ' group and time come from the same database as the status row.

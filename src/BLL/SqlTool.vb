@@ -9,8 +9,11 @@ Public Class SqlTool
     Public Shared Function ExecQuery(sql As String, conn As String) As DataTable
         Dim dr = SqlHelper.ExecuteReader(conn, CommandType.Text, sql)
         Dim dt As New DataTable("anysql")
-        dt.Load(dr)
-        dr.Close()
+        Try
+            dt.Load(dr)
+        Finally
+            dr.Close()
+        End Try
         Return dt
     End Function
 
@@ -30,10 +33,13 @@ Public Class SqlTool
     Public Shared Function getSingleField(sql As String, conn As String) As String
         Dim dr = SqlHelper.ExecuteReader(conn, CommandType.Text, sql)
         Dim re As String = String.Empty
-        If dr.Read() Then
-            re = dr(0).ToString
-        End If
-        dr.Close()
+        Try
+            If dr.Read() Then
+                re = dr(0).ToString
+            End If
+        Finally
+            dr.Close()
+        End Try
         Return re
     End Function
 

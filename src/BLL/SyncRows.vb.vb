@@ -74,14 +74,14 @@ Public Class SyncRows
             Return result
         Else
             ' Both bounds drop the time of day and are sent as date-only strings, with the month
-            ' written without a leading zero.
+            ' written without a leading zero; the end bound is the day after endTime.
             Dim para() As SqlParameter = { _
                 New SqlParameter("@SyncItemId", itemID), _
                 New SqlParameter("@SyncTimeS", startTime.ToString("yyyy-M-dd")), _
-                New SqlParameter("@SyncTimeE", endTime.ToString("yyyy-M-dd"))}
+                New SqlParameter("@SyncTimeE", endTime.AddDays(1).ToString("yyyy-M-dd"))}
 
-            ' SQL BETWEEN includes both bounds. Rows come back ordered by SyncTime.
-            Return myDal.GetObjectByCondition("SyncItemId=@SyncItemId And [SyncTime] Between @SyncTimeS And @SyncTimeE", para, "SyncTime")
+            ' Both whole days are included. Rows come back ordered by SyncTime.
+            Return myDal.GetObjectByCondition("SyncItemId=@SyncItemId And [SyncTime] >= @SyncTimeS And [SyncTime] < @SyncTimeE", para, "SyncTime")
         End If
 
     End Function

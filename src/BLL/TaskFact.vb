@@ -54,10 +54,9 @@ Public Class TaskFact
             StationWo.setType(System.Type.GetType("StationDAL.BLL." & Me.GetType.Name))
             Return StationWo.callMethod("GetProgressByDate", tDate, PlanID)
         Else
-            ' tDate is formatted with the current culture and includes its time part. Only rows
-            ' whose TaskDate equals that exact value as the server reads it are matched.
-            Dim sql = String.Format("Select * From [TaskFact] Where [TaskDate]='{0}' and [TaskPlanID]='{1}'", tDate, PlanID)
-            Dim ds = SqlHelper.ExecuteDataset(myDal.connectionString, CommandType.Text, sql)
+            ' tDate includes its time part. Only rows whose TaskDate equals that exact value are matched.
+            Dim sql = "Select * From [TaskFact] Where [TaskDate]=@TaskDate and [TaskPlanID]=@TaskPlanID"
+            Dim ds = SqlHelper.ExecuteDataset(myDal.connectionString, CommandType.Text, sql, New SqlClient.SqlParameter("@TaskDate", tDate), New SqlClient.SqlParameter("@TaskPlanID", PlanID))
             Return ExpandProperty(GetSingleObjectFromList(myDal.ConvertTableToObject(ds.Tables(0))))
         End If
         

@@ -97,9 +97,13 @@ Namespace BLL
         End Function
 
         Public Function GetUserBlock(ByVal id As Integer) As Model.UserBlockInfo
-            ' This overload has no remote branch and always reads the local database, whatever
-            ' LocalLogin holds.
-            Return GetObjectByID(id)
+            If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
+                '调用webservice
+                SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
+                Return DirectCast(SharedBLL.StationWo.callMethod("GetUserBlock", id), Model.UserBlockInfo)
+            Else
+                Return GetObjectByID(id)
+            End If
         End Function
 
         Public Function GetUserBlock(ByVal uniqueId As String) As Model.UserBlockInfo

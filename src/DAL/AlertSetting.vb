@@ -22,7 +22,7 @@ Namespace DAL
             Dim ds As DataSet
             Dim sql As String
             Dim prams() As SqlClient.SqlParameter
-            sql = "SELECT count(*) FROM dbo.LocateSurveryItem AS a, dbo.SurveryGroup AS b where a.AlertSettingID = @aid or b.AlertSettingID =  @aid"
+            sql = "SELECT (SELECT count(*) FROM dbo.LocateSurveryItem AS a where a.AlertSettingID = @aid) + (SELECT count(*) FROM dbo.SurveryGroup AS b where b.AlertSettingID =  @aid)"
 
             prams = {New SqlClient.SqlParameter("@aid", aid)}
             ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, prams)

@@ -49,11 +49,15 @@ Public Class DiggingProgressInfo
 
 
         ' True as soon as one matching row exists. TOP 1 limits the read to a single ID.
-        If readerSql.HasRows Then
-            Return True
-        Else
-            Return False
-        End If
+        Try
+            If readerSql.HasRows Then
+                Return True
+            Else
+                Return False
+            End If
+        Finally
+            readerSql.Close()
+        End Try
 
     End Function
 

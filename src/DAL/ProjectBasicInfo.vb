@@ -23,9 +23,9 @@ Public Class ProjectBasicInfo
     Public Function IsRemoteHasRecord(ByVal mCNNString As String) As Boolean Implements IProjectBasicInfo.IsRemoteHasRecord
         Dim sql As String
         sql = "SELECT Top 1 [ID] FROM ProjectBasicInfo WHERE (FreshType < 2 OR FreshType > 2) "
-        Dim reader As SqlDataReader = SqlHelper.ExecuteReader(mCNNString, CommandType.Text, sql)
-
-        Return reader.HasRows
+        Using reader As SqlDataReader = SqlHelper.ExecuteReader(mCNNString, CommandType.Text, sql)
+            Return reader.HasRows
+        End Using
 
 
     End Function

@@ -71,7 +71,7 @@ Public Class ShieldRing
         sql &= " Where a.DigLineName = @DigLineName And a.sDate = @sDate And a.FreshType <> 2 "
         Dim parameters As SqlParameter() = New SqlParameter() {
             New SqlParameter("@DigLineName", digLineName),
-            New SqlParameter("@sDate", time.ToString)
+            New SqlParameter("@sDate", time)
         }
         Dim ds As DataSet = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, parameters)
         Return ConvertTableToObject(ds.Tables(0))

@@ -26,7 +26,7 @@ Public Class Supervising_Note
 
     Public Function GetSupervisingNotesByTimeRegion(ByVal startTime As Date, ByVal endTime As Date) As System.Collections.Generic.List(Of StationDAL.Model.Supervising_NoteInfo) Implements StationDAL.IDAL.ISupervising_Note.GetSupervisingNotesByTimeRegion
         Dim paras As SqlClient.SqlParameter() = New SqlClient.SqlParameter() {New SqlClient.SqlParameter("@StartTime", startTime), New SqlClient.SqlParameter("@EndTime", endTime)}
-        Dim sqlWhere As String = "[StartTime]=@StartTime AND [EndTime]=@EndTime"
+        Dim sqlWhere As String = "[StartTime]>=@StartTime AND [EndTime]<=@EndTime"
         Return GetObjectByCondition(sqlWhere, paras, "StartTime")
     End Function
 

@@ -497,9 +497,9 @@ Namespace DAL
             Next
             Dim dicGV As Dictionary(Of String, String) = Me.GetALLGroupAndValueByNearly()
             For Each gn As String In dicGV.Keys
-                ' Group entries go into the same dictionary as point entries. Add throws if a
-                ' group name equals a point name already present.
-                dic.Add(gn, dicGV(gn))
+                ' Group entries go into the same dictionary as point entries. A group name equal
+                ' to a point name already present is skipped.
+                If Not dic.ContainsKey(gn) Then dic.Add(gn, dicGV(gn))
             Next
             Return dic
         End Function
@@ -881,7 +881,7 @@ Namespace DAL
             ' throwing.
             Try
 
-                Dim cnn As New SqlClient.SqlConnection(Me.connectionString)
+                Using cnn As New SqlClient.SqlConnection(Me.connectionString)
 
                 cnn.Open()
                 Dim cmd As New SqlClient.SqlCommand()
@@ -911,6 +911,7 @@ Namespace DAL
                 sda.Fill(dt)
 
                 Return dt
+                End Using
 
             Catch ex As Exception
                 Return Nothing
@@ -922,11 +923,11 @@ Namespace DAL
             ' Builds a 15-digit number from the clock, two-digit year down to milliseconds, which
             ' fits in Int64. When a second call lands in the same millisecond, the last value is
             ' raised by one instead, so two calls in one millisecond give N and N+1 and a third
-            ' gives N+2. The state lives in instance fields, so the values only increase within
-            ' one instance.
+            ' gives N+2, until the clock passes the last value. The state lives in instance
+            ' fields, so the values only increase within one instance.
             Dim str As String = Now.ToString("yyMMddHHmmssfff")
             Dim rq As Int64 = CType(str, Int64)
-            If rq = flagTicks Then
+            If rq <= ticks Then
                 ticks += 1
             Else
                 flagTicks = rq

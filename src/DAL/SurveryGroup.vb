@@ -222,7 +222,7 @@ Namespace DAL
         Public Function GetTicks() As Long
             Dim sNow As String = Now.ToString("yyMMddHHmmssfff")
             Dim i As Long = CType(sNow, Long)
-            If i = flagTicks Then
+            If i <= ticks Then
                 ticks = ticks + 1
                 Return ticks
             Else

@@ -205,9 +205,9 @@ Public Class SurveryPoint
 
         Dim ds As DataSet = SqlHelper.ExecuteDataset(connectionString, CommandType.Text, strSQL, sqlp)
 
-        ' No Try here. If the group has no top-wall point, indexing (0) throws to the caller. If
+        ' No Try here. If the group has no top-wall point, Nothing is returned. If
         ' there are several, the first row of the unordered result is taken.
-        Return ConvertTableToObject(ds.Tables(0))(0)
+        Return ConvertTableToObject(ds.Tables(0)).FirstOrDefault()
 
     End Function
 
@@ -351,13 +351,13 @@ Public Class SurveryPoint
     ''' <summary>
     ''' Builds a 15-digit number from the clock down to milliseconds, which fits easily in a Long.
     ''' Within one millisecond each further call adds 1 to the last value, so stamp S gives S, S+1,
-    ''' S+2. When the millisecond changes it restarts at the new stamp.
+    ''' S+2. Once the clock's stamp passes the last value it restarts at that stamp.
     ''' </summary>
     Public Function GetTicks() As Long Implements ISurveryPoint.GetTicks
         Dim strTicks As String = Now.ToString("yyMMddHHmmssfff")
         Dim start As Long = CLng(strTicks)
 
-        If start = flagTicks Then
+        If start <= ticks Then
             ticks = ticks + 1
         Else
             flagTicks = start

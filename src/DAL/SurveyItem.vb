@@ -55,7 +55,7 @@ Namespace DAL
 
             Dim ds As DataSet = Helper.SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, parameters)
 
-            Return ConvertTableToObject(ds.Tables(0))(0)
+            Return ConvertTableToObject(ds.Tables(0)).FirstOrDefault()
 
         End Function
 

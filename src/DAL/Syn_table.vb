@@ -51,9 +51,9 @@ Public Class Syn_table
                 item = item & "@tablename" & i.ToString & ","
                 params.Add(New SqlParameter("@tablename" & i.ToString, tablename(i).ToString))
             Next
-            ' This drops the trailing comma. An empty list leaves item empty, so Remove(-1) throws
-            ' ArgumentOutOfRangeException; pass Nothing instead to read all rows.
-            item = item.Remove(item.Length - 1)
+            ' This drops the trailing comma. An empty list matches no row; pass Nothing instead to
+            ' read all rows.
+            item = If(item = "", "NULL", item.Remove(item.Length - 1))
             sql = "select LocalTime,tablename from Syn_table where tablename in (" & item & ")"
         End If
 
@@ -90,7 +90,7 @@ Public Class Syn_table
                 item = item & "@tablename" & i.ToString & ","
                 params.Add(New SqlParameter("@tablename" & i.ToString, tablename(i).ToString))
             Next
-            item = item.Remove(item.Length - 1)
+            item = If(item = "", "NULL", item.Remove(item.Length - 1))
             sql = "select receiveservertime,tablename from Syn_table where tablename in (" & item & ")"
         End If
 

@@ -139,12 +139,12 @@ Public Class exlDataSetting
     ''' <summary>
     ''' Turns the current time into a yyMMddHHmmssfff number: 15 digits, which fit in a Long. A
     ''' second call in the same millisecond returns the previous value plus 1, for example N then
-    ''' N+1.
+    ''' N+1, until the clock passes the last value.
     ''' </summary>
     Public Function GetTicks() As Long
         Dim tmpTicks As String = DateAndTime.Now.ToString("yyMMddHHmmssfff")
         Dim tmpSecond As Long = CLng(tmpTicks)
-        If tmpSecond = flagTicks Then
+        If tmpSecond <= ticks Then
             ticks = ticks + 1
         Else
             flagTicks = tmpSecond

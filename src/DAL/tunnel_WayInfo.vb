@@ -28,8 +28,8 @@ Public Class tunnel_WayInfo
 	''' </summary>
 	''' <returns></returns>
 	Public Function GetLastWayInfo() As List(Of Model.Tunnel_WayInfo) Implements Itunnel_WayInfo.GetLastWayInfo
-		' The list holds at most one row and is empty when the table has no rows.
-		Dim sql As String = "SELECT TOP 1 * FROM [tunnel_WayInfo]"
+		' The list holds at most one row, the last one written, and is empty when the table has no rows.
+		Dim sql As String = "SELECT TOP 1 * FROM [tunnel_WayInfo] ORDER BY FreshTime DESC"
 		Dim ds As DataSet = SoilNET.Framework.Helper.SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql)
 		Return ConvertTableToObject(ds.Tables(0))
 	End Function

@@ -442,6 +442,11 @@ Public Class MonitoringTests
         ' Raw SQL: type 0 is text.
         Dim raw = bll.ExecuteDataTable("SELECT SurveryPointName FROM SurveryPoint WHERE SurveryGroup = @g", {New SqlParameter("@g", g.SurveryGroup)}, 0, 30)
         Assert.Equal({"MT18e p"}, Column(raw, "SurveryPointName"))
+        ' Each call gives its connection back: a pool of one serves them all.
+        Dim onePool As New SurveryData(F.ConnectionString & ";Max Pool Size=1")
+        For i = 1 To 2
+            Assert.Equal(1, onePool.ExecuteDataTable("SELECT 1", {}, 0, 30).Rows.Count)
+        Next
     End Sub
 
     <Fact>
@@ -466,6 +471,15 @@ Public Class MonitoringTests
         Assert.True(bll.getcountbyAlertId(used.AlertSettingID))
         Assert.True(bll.getcountbyAlertId(byGroup.AlertSettingID))
         Assert.False(bll.getcountbyAlertId(spare.AlertSettingID))
+        ' A group's setting is in use on a station that has no item yet.
+        F.WithNewDatabase(
+        Sub(cs)
+            Dim first As New AlertSettingInfo With {.AlertSettingName = "MT19 first"}
+            Dim alerts As New AlertSetting(cs)
+            alerts.Add(first)
+            Call New SurveryGroup(cs).Add(New SurveryGroupInfo With {.SurveryGroupName = "MT19 g", .AlertSettingID = first.AlertSettingID})
+            Assert.True(alerts.getcountbyAlertId(first.AlertSettingID))
+        End Sub)
         Assert.Equal(-3.0, bll.GetAlertSetting(spare.AlertSettingID.ToString()).LowerLimitAlertValue)
         Assert.Null(bll.GetAlertSetting(Guid.NewGuid()))
         Assert.Equal(3, bll.GetAllAlertSetting().Where(Function(a) If(a.AlertSettingName, "").StartsWith("MT19")).Count())
@@ -491,6 +505,7 @@ Public Class MonitoringTests
         Assert.Equal("FF0000", F.Bll.SurveyItem.GetProjectByName("MT19 沉降").CurveColor.CurveColorValue)
         Assert.Null(F.Bll.SurveyItem.GetProjectByName("MT19 收敛").CurveColor)
         Assert.Null(F.Bll.SurveyItem.GetProjectByName("MT19 none"))
+        Assert.Null(New StationDAL.DAL.SurveyItem(F.ConnectionString).GetProjectByName("MT19 none"))
         Assert.Equal(coloured.SurveryItemID, F.Bll.SurveyItem.GetProject("MT19 沉降").SurveryItemID)
         Assert.Equal("MT19 red", F.Bll.SurveyItem.GetSurveyItem(coloured.SurveryItemID).CurveColor.CurveColorName)
         Assert.Equal(2, F.Bll.SurveyItem.GetAllSurveyItem().Where(Function(i) If(i.SurveryItemName, "").StartsWith("MT19")).Count())

@@ -43,6 +43,20 @@ Public Class StationFixture
         Return "127.0.0.1:" & _servicePort
     End Function
 
+    ''' <summary>Runs body on the connection string of a new database, on a stand-in of its own.</summary>
+    Public Sub WithNewDatabase(body As Action(Of String))
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "stationdal-other-" & Guid.NewGuid().ToString("N") & ".db")
+        Dim other As New SqlServerStandIn.Server(0, file)
+        other.Start()
+        Try
+            body("Data Source=127.0.0.1," & other.Port & ";Initial Catalog=Station;User ID=sa;Password=x;Encrypt=False")
+        Finally
+            other.Stop()
+            SqlClient.SqlConnection.ClearAllPools()
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If _service IsNot Nothing Then _service.Kill()
         _server.Stop()

@@ -156,10 +156,10 @@ Public Class SyncAndRecordsTests
     End Sub
 
     <Fact>
-    Public Sub J8_ReportData_ReadsTheViewForATimeAndItemName()
+    Public Sub J8_ReportData_ReadsTheViewForATimeRangeAndItemName()
         Dim at = New DateTime(2024, 5, 1, 8, 0, 0)
         For Each p In {NewPoint("J8 item"), NewPoint("J8 other item")}
-            For Each t In {at, at.AddDays(1)}
+            For Each t In {at, at.AddDays(1), at.AddDays(3)}
                 Dim time As New SurveryTimeInfo With {.SurveryTime = t}
                 F.Bll.SurveryTime.Add(time)
                 F.Bll.SurveryData.Add(New SurveryDataInfo With {.SurveryPointID = p.SurveryPointID, .SurveryTimeID = time.SurveryTimeID, .SurveryPointDecimalValue = t.Day})
@@ -168,11 +168,11 @@ Public Class SyncAndRecordsTests
         Dim saved = SharedBLL.Staconnstring
         SharedBLL.Staconnstring = F.ConnectionString
         Try
-            Dim rows = ReportData.GetReportData("2024-05-01 08:00:00", "J8 item", Nothing).Tables(0).Rows
-            Assert.Equal(1, rows.Count)
-            Assert.Equal("J8 item", CStr(rows(0)("SurveryPointName")))
-            Assert.Equal(1D, CDec(rows(0)("SurveryPointDecimalValue")))
-            Assert.Equal(0, ReportData.GetReportData("2024-05-03 08:00:00", "J8 item", Nothing).Tables(0).Rows.Count)
+            Dim rows = ReportData.GetReportData("2024-05-01 00:00:00", "2024-05-03 00:00:00", "J8 item").Tables(0).Rows
+            Assert.Equal(2, rows.Count)
+            Assert.All(rows.Cast(Of DataRow), Sub(r) Assert.Equal("J8 item", CStr(r("SurveryPointName"))))
+            Assert.Equal({1D, 2D}, rows.Cast(Of DataRow).Select(Function(r) CDec(r("SurveryPointDecimalValue"))).OrderBy(Function(v) v))
+            Assert.Equal(0, ReportData.GetReportData("2024-05-05 00:00:00", "2024-05-06 00:00:00", "J8 item").Tables(0).Rows.Count)
         Finally
             SharedBLL.Staconnstring = saved
         End Try
@@ -206,6 +206,8 @@ Public Class SyncAndRecordsTests
         Assert.Single(syn.GetLocalSynTable(cs).Tables(0).Select("TableName = 'SurveryData'"))
         Assert.Equal(250L, CLng(syn.GetLocalTime(cs).Tables(0).Select("tablename = 'J9 b'")(0)("receiveservertime")))
         Assert.Equal(2, syn.GetLocalTime(cs, New ArrayList From {"J9 a", "J9 b"}).Tables(0).Rows.Count)
+        Assert.Equal(0, syn.GetLocalTime(cs, New ArrayList()).Tables(0).Rows.Count)
+        Assert.Equal(0, syn.ServerLocalTime(New ArrayList()).Tables(0).Rows.Count)
 
         WithServer(Sub()
                        Assert.Equal(1, syn.IsComplete(cs, New ArrayList From {"J9 a"}))
@@ -217,11 +219,8 @@ Public Class SyncAndRecordsTests
 
     <Fact>
     Public Sub J9_AClientDatabaseIsComparedWithTheServersByTableName()
-        Dim clientFile = IO.Path.Combine(IO.Path.GetTempPath(), "stationdal-client-" & Guid.NewGuid().ToString("N") & ".db")
-        Dim client As New SqlServerStandIn.Server(0, clientFile)
-        client.Start()
-        Try
-            Dim clientCs = "Data Source=127.0.0.1," & client.Port & ";Initial Catalog=Station;User ID=sa;Password=x;Encrypt=False"
+        F.WithNewDatabase(
+        Sub(clientCs)
             Exec("INSERT INTO Syn_table (TableName, LocalTime, ReceiveServerTime) VALUES ('J9 x', 200, 0)")
             Exec("INSERT INTO Syn_table (TableName, LocalTime, ReceiveServerTime) VALUES ('J9 y', 300, 0)")
             Exec("INSERT INTO syn_deletes (id) VALUES (9)")
@@ -237,11 +236,7 @@ Public Class SyncAndRecordsTests
                            Assert.Equal(2, syn.IsComplete(clientCs, tables))
                            Assert.False(syn.IsSynComplete(clientCs))
                        End Sub)
-        Finally
-            client.Stop()
-            SqlClient.SqlConnection.ClearAllPools()
-            IO.File.Delete(clientFile)
-        End Try
+        End Sub)
     End Sub
 
     <Fact>
@@ -278,6 +273,7 @@ Public Class SyncAndRecordsTests
         Assert.Null(F.Bll.SyncRows.GetSyncRowByPKValue(Guid.NewGuid()))
         Assert.Equal(2, F.Bll.SyncRows.GetSyncRowByItem(item.SyncItemId).Count)
         Assert.Equal(2, F.Bll.SyncRows.GetSyncRowsByTime(item.SyncItemId, Now.AddDays(-1), Now.AddDays(1)).Count)
+        Assert.Equal(2, F.Bll.SyncRows.GetSyncRowsByTime(item.SyncItemId, Now, Now).Count)
         Assert.Empty(F.Bll.SyncRows.GetSyncRowsByTime(item.SyncItemId, Now.AddDays(-3), Now.AddDays(-2)))
         F.Bll.SyncRows.ClearData()
         Assert.Empty(F.Bll.SyncRows.GetSyncRowByItem(item.SyncItemId))
@@ -416,6 +412,7 @@ Public Class SyncAndRecordsTests
         Next
         Assert.Equal("J37 note 3", F.Bll.Supervising_Note.GetSupervisingNote("J37-N3").NoteTitle)
         Assert.Equal("J37-N3", F.Bll.Supervising_Note.GetSupervisingNotesByTimeRegion(New DateTime(2030, 1, 3), New DateTime(2030, 1, 4)).Single().NoteNum)
+        Assert.Equal({"J37-N1", "J37-N3"}, F.Bll.Supervising_Note.GetSupervisingNotesByTimeRegion(New DateTime(2030, 1, 1), New DateTime(2030, 1, 5)).Select(Function(n) n.NoteNum))
         Assert.Equal("J37-N5", F.Bll.Supervising_Note.GetSupervisingNotesByTime(New DateTime(2030, 1, 5, 9, 30, 0)).NoteNum)
         Assert.Equal({"J37-N5", "J37-N3"}, F.Bll.Supervising_Note.GetSupervisingNotesByCount(2).Select(Function(n) n.NoteNum))
 

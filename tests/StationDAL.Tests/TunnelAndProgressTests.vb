@@ -22,7 +22,7 @@ Public Class TunnelAndProgressTests
         Assert.Equal("J23 way A", F.Bll.Tunnel_WayInfo.GetWayInfoByWayID(wayA.WayID).WayName)
         Assert.Null(F.Bll.Tunnel_WayInfo.GetWayInfoByWayName("J23 no such way"))
         Assert.Contains(F.Bll.Tunnel_WayInfo.GetTunnelWay(), Function(w) w.WayID = wayA.WayID)
-        Assert.NotNull(F.Bll.Tunnel_WayInfo.GetLastWayInfo())
+        Assert.Equal(wayB.WayID, F.Bll.Tunnel_WayInfo.GetLastWayInfo().WayID)
 
         For Each r In {2, 1}
             F.Bll.Tunnel_RingInfo.Add(New Model.Tunnel_RingInfo With {.WayID = wayA.WayID, .RingID = r})
@@ -83,6 +83,7 @@ Public Class TunnelAndProgressTests
         F.Bll.ShieldRing.Add(ring("J24 line A", t2, p2, 20))
         F.Bll.ShieldRing.Add(ring("J24 line A", t1, p1, 10))
         F.Bll.ShieldRing.Add(ring("J24 line B", t1, p1, 30))
+        F.Bll.ShieldRing.Add(ring("J24 line B", t2.AddMilliseconds(500), p2, 31))
         Dim gone = ring("J24 line A", t1, p2, 40)
         F.Bll.ShieldRing.Add(gone)
         F.Bll.ShieldRing.Delete(gone)
@@ -97,6 +98,7 @@ Public Class TunnelAndProgressTests
 
         Assert.Equal({10}, F.Bll.ShieldRing.GetShieldRingDataByLineAndTime("J24 line A", t1).Select(Function(r) r.FinishRingCount))
         Assert.Equal({30}, F.Bll.ShieldRing.GetShieldRingDataByLineAndTime("J24 line B", t1).Select(Function(r) r.FinishRingCount))
+        Assert.Equal({31}, F.Bll.ShieldRing.GetShieldRingDataByLineAndTime("J24 line B", t2.AddMilliseconds(500)).Select(Function(r) r.FinishRingCount))
     End Sub
 
     <Fact>
@@ -174,7 +176,10 @@ Public Class TunnelAndProgressTests
         Assert.Equal(0, F.Bll.ProjectBasicInfo.GetGroupItemListByGroupName("J27 no such sec").Rows.Count)
         Assert.Superset(New HashSet(Of String) From {"20", "25"}, New HashSet(Of String)(F.Bll.ProjectBasicInfo.GetHoleWidth()))
         Assert.Equal(4, F.Bll.ProjectBasicInfo.GetAllData().Where(Function(r) r.GroupName Like "J27*").Count())
-        Assert.True(F.Bll.ProjectBasicInfo.IsRemoteHasRecord(F.ConnectionString))
+        ' Each call gives its connection back: a pool of one serves them all.
+        For i = 1 To 2
+            Assert.True(F.Bll.ProjectBasicInfo.IsRemoteHasRecord(F.ConnectionString & ";Max Pool Size=1"))
+        Next
     End Sub
 
     <Fact>
@@ -198,8 +203,9 @@ Public Class TunnelAndProgressTests
         Assert.Equal(1, F.Bll.DiggingProgressInfo.DeleteEntire("J28 sec", times(1)))
         Assert.Equal({t1}, F.Bll.DiggingProgressInfo.GetRecTimeList_Distinct("J28 sec").Select(Function(t) CDate(t)))
 
-        Assert.True(F.Bll.DiggingProgressInfo.IsRemoteHasRecord(F.ConnectionString, "J28 sec"))
-        Assert.False(F.Bll.DiggingProgressInfo.IsRemoteHasRecord(F.ConnectionString, "J28 no such sec"))
+        ' Each call gives its connection back: a pool of one serves them all.
+        Assert.True(F.Bll.DiggingProgressInfo.IsRemoteHasRecord(F.ConnectionString & ";Max Pool Size=1", "J28 sec"))
+        Assert.False(F.Bll.DiggingProgressInfo.IsRemoteHasRecord(F.ConnectionString & ";Max Pool Size=1", "J28 no such sec"))
     End Sub
 
     <Fact>
@@ -357,7 +363,13 @@ Public Class TunnelAndProgressTests
         Assert.Equal(1.0, done("J34 south pit"))
         Assert.Equal(2, done.Count)
         Assert.Equal(75, F.Bll.TaskFact.GetProgressByPlan(north.TaskPlanID).Sum(Function(f) f.TaskFactWorkload))
-        Assert.Equal(45, F.Bll.TaskFact.GetProgressByDate(New DateTime(2024, 8, 2), north.TaskPlanID).TaskFactWorkload)
+        Dim culture = Globalization.CultureInfo.CurrentCulture
+        Globalization.CultureInfo.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            Assert.Equal(45, F.Bll.TaskFact.GetProgressByDate(New DateTime(2024, 8, 2), north.TaskPlanID).TaskFactWorkload)
+        Finally
+            Globalization.CultureInfo.CurrentCulture = culture
+        End Try
         Assert.Null(F.Bll.TaskFact.GetProgressByDate(New DateTime(2024, 8, 2), south.TaskPlanID))
         Assert.Equal("J34 south pit", F.Bll.TaskFact.GetCurrentProgress(south.TaskPlanID).TaskPlan.TaskPlanName)
     End Sub
