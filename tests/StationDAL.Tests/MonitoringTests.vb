@@ -442,8 +442,7 @@ Public Class MonitoringTests
         ' Raw SQL: type 0 is text.
         Dim raw = bll.ExecuteDataTable("SELECT SurveryPointName FROM SurveryPoint WHERE SurveryGroup = @g", {New SqlParameter("@g", g.SurveryGroup)}, 0, 30)
         Assert.Equal({"MT18e p"}, Column(raw, "SurveryPointName"))
-        ' Each call gives its connection back: a pool of one serves them all.
-        Dim onePool As New SurveryData(F.ConnectionString & ";Max Pool Size=1")
+        Dim onePool As New SurveryData(F.PoolOfOne)
         For i = 1 To 2
             Assert.Equal(1, onePool.ExecuteDataTable("SELECT 1", {}, 0, 30).Rows.Count)
         Next

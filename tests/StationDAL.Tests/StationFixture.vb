@@ -14,10 +14,21 @@ Public Class StationFixture
     Public Sub New()
         _server = New SqlServerStandIn.Server(0, DatabaseFile)
         _server.Start()
-        ConnectionString = "Data Source=127.0.0.1," & _server.Port & ";Initial Catalog=Station;User ID=sa;Password=x;Encrypt=False"
+        ConnectionString = ConnectionStringOf(_server)
         SharedBLL.LocalLogin = Nothing
         Bll = New SharedBLL(ConnectionString)
     End Sub
+
+    Private Shared Function ConnectionStringOf(server As SqlServerStandIn.Server) As String
+        Return "Data Source=127.0.0.1," & server.Port & ";Initial Catalog=Station;User ID=sa;Password=x;Encrypt=False"
+    End Function
+
+    ''' <summary>This database with a pool of one connection: calls that give theirs back all get it.</summary>
+    Public ReadOnly Property PoolOfOne As String
+        Get
+            Return ConnectionString & ";Max Pool Size=1"
+        End Get
+    End Property
 
     Private _service As Process
     Private _servicePort As Integer
@@ -49,7 +60,7 @@ Public Class StationFixture
         Dim other As New SqlServerStandIn.Server(0, file)
         other.Start()
         Try
-            body("Data Source=127.0.0.1," & other.Port & ";Initial Catalog=Station;User ID=sa;Password=x;Encrypt=False")
+            body(ConnectionStringOf(other))
         Finally
             other.Stop()
             SqlClient.SqlConnection.ClearAllPools()

@@ -176,9 +176,8 @@ Public Class TunnelAndProgressTests
         Assert.Equal(0, F.Bll.ProjectBasicInfo.GetGroupItemListByGroupName("J27 no such sec").Rows.Count)
         Assert.Superset(New HashSet(Of String) From {"20", "25"}, New HashSet(Of String)(F.Bll.ProjectBasicInfo.GetHoleWidth()))
         Assert.Equal(4, F.Bll.ProjectBasicInfo.GetAllData().Where(Function(r) r.GroupName Like "J27*").Count())
-        ' Each call gives its connection back: a pool of one serves them all.
         For i = 1 To 2
-            Assert.True(F.Bll.ProjectBasicInfo.IsRemoteHasRecord(F.ConnectionString & ";Max Pool Size=1"))
+            Assert.True(F.Bll.ProjectBasicInfo.IsRemoteHasRecord(F.PoolOfOne))
         Next
     End Sub
 
@@ -203,9 +202,8 @@ Public Class TunnelAndProgressTests
         Assert.Equal(1, F.Bll.DiggingProgressInfo.DeleteEntire("J28 sec", times(1)))
         Assert.Equal({t1}, F.Bll.DiggingProgressInfo.GetRecTimeList_Distinct("J28 sec").Select(Function(t) CDate(t)))
 
-        ' Each call gives its connection back: a pool of one serves them all.
-        Assert.True(F.Bll.DiggingProgressInfo.IsRemoteHasRecord(F.ConnectionString & ";Max Pool Size=1", "J28 sec"))
-        Assert.False(F.Bll.DiggingProgressInfo.IsRemoteHasRecord(F.ConnectionString & ";Max Pool Size=1", "J28 no such sec"))
+        Assert.True(F.Bll.DiggingProgressInfo.IsRemoteHasRecord(F.PoolOfOne, "J28 sec"))
+        Assert.False(F.Bll.DiggingProgressInfo.IsRemoteHasRecord(F.PoolOfOne, "J28 no such sec"))
     End Sub
 
     <Fact>
