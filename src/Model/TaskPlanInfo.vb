@@ -160,8 +160,7 @@ Public Class TaskPlanInfo
     ''' </summary>
     Overrides Function ToString() As String
         If Me.TaskPlanName IsNot Nothing Then
-            ' Calling ToString on a String returns that same string.
-            Return Me.TaskPlanName.ToString
+            Return Me.TaskPlanName
         Else
             Return MyBase.ToString
         End If

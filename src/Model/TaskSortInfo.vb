@@ -89,7 +89,7 @@ Namespace Model
         ''' </summary>
         Public Overrides Function ToString() As String
             If TaskSortName IsNot Nothing Then
-                Return TaskSortName.ToString
+                Return TaskSortName
             End If
             Return MyBase.ToString
         End Function
