@@ -19,8 +19,7 @@ Namespace BLL
 				SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
 				' The string passed to callMethod must match this method's name, so renaming one
 				' needs the other renamed too.
-				Dim lo As List(Of TBMSurveryDataInfo) = SharedBLL.StationWo.callMethod("GetData", ringID)
-				Return lo
+				Return SharedBLL.StationWo.callMethod("GetData", ringID)
 			Else
 				Return myDal.GetData(ringID)
 			End If
@@ -44,8 +43,7 @@ Namespace BLL
 		Public Function GetTBMSurveryData(ByVal id As Integer) As TBMSurveryDataInfo
 			If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
 				SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-				Dim lo As TBMSurveryDataInfo = SharedBLL.StationWo.callMethod("GetTBMSurveryData", id)
-				Return lo
+				Return SharedBLL.StationWo.callMethod("GetTBMSurveryData", id)
 			Else
 				Return GetObjectByID(id)
 			End If
@@ -58,8 +56,7 @@ Namespace BLL
 		Public Function GetTBMSurveryData(ByVal uniqueId As String) As TBMSurveryDataInfo
 			If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
 				SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-				Dim lo As TBMSurveryDataInfo = SharedBLL.StationWo.callMethod("GetTBMSurveryData", uniqueId)
-				Return lo
+				Return SharedBLL.StationWo.callMethod("GetTBMSurveryData", uniqueId)
 			Else
 				Return GetObjectByID(uniqueId)
 			End If
@@ -68,8 +65,7 @@ Namespace BLL
 		Public Function GetTBMSurveryData(ByVal uniqueId As Guid) As TBMSurveryDataInfo
 			If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
 				SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-				Dim lo As TBMSurveryDataInfo = SharedBLL.StationWo.callMethod("GetTBMSurveryData", uniqueId)
-				Return lo
+				Return SharedBLL.StationWo.callMethod("GetTBMSurveryData", uniqueId)
 			Else
 				Return GetObjectByID(uniqueId)
 			End If
@@ -78,8 +74,7 @@ Namespace BLL
 		Public Function GetAllTBMSurveryData() As List(Of TBMSurveryDataInfo)
 			If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
 				SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-				Dim lo As List(Of TBMSurveryDataInfo) = SharedBLL.StationWo.callMethod("GetAllTBMSurveryData", Nothing)
-				Return lo
+				Return SharedBLL.StationWo.callMethod("GetAllTBMSurveryData", Nothing)
 			Else
 				Return GetAllObjects()
 			End If

@@ -39,8 +39,7 @@ Namespace BLL
 				' StationDAL.BLL would give a name Type.GetType cannot resolve.
 				SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
 				' The remote method name is a literal string. Keep it equal to this method's name.
-				Dim lo As TBMSurveryItemInfo = SharedBLL.StationWo.callMethod("GetTBMSurveryItem", id)
-				Return lo
+				Return SharedBLL.StationWo.callMethod("GetTBMSurveryItem", id)
 			Else
 				Return GetObjectByID(id)
 			End If
@@ -50,8 +49,7 @@ Namespace BLL
 		Public Function GetTBMSurveryItem(ByVal uniqueId As String) As TBMSurveryItemInfo
 			If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
 				SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-				Dim lo As TBMSurveryItemInfo = SharedBLL.StationWo.callMethod("GetTBMSurveryItem", uniqueId)
-				Return lo
+				Return SharedBLL.StationWo.callMethod("GetTBMSurveryItem", uniqueId)
 			Else
 				Return GetObjectByID(uniqueId)
 			End If
@@ -61,8 +59,7 @@ Namespace BLL
 		Public Function GetTBMSurveryItem(ByVal uniqueId As Guid) As TBMSurveryItemInfo
 			If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
 				SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-				Dim lo As TBMSurveryItemInfo = SharedBLL.StationWo.callMethod("GetTBMSurveryItem", uniqueId)
-				Return lo
+				Return SharedBLL.StationWo.callMethod("GetTBMSurveryItem", uniqueId)
 			Else
 				Return GetObjectByID(uniqueId)
 			End If
@@ -73,8 +70,7 @@ Namespace BLL
 			If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
 				SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
 				' This query takes no argument, so Nothing is passed in its place.
-				Dim lo As List(Of TBMSurveryItemInfo) = SharedBLL.StationWo.callMethod("GetAllTBMSurveryItem", Nothing)
-				Return lo
+				Return SharedBLL.StationWo.callMethod("GetAllTBMSurveryItem", Nothing)
 			Else
 				Return GetAllObjects()
 			End If

@@ -15,8 +15,7 @@ Namespace BLL
                 ' setType must precede callMethod on the shared StationWo, and the literal method
                 ' names must match this class's method names.
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim lo As List(Of Tunnel_DataInfo) = SharedBLL.StationWo.callMethod("GetDataByRingID", wayID, ringID)
-                Return lo
+                Return SharedBLL.StationWo.callMethod("GetDataByRingID", wayID, ringID)
             Else
                 ' On the local path, related item details are filled before return. Remote results
                 ' come back as the service sent them.
@@ -27,8 +26,7 @@ Namespace BLL
         Public Function GetOneData(ByVal wayID As String, ByVal ringID As Integer, ByVal itemID As String) As Tunnel_DataInfo
             If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim lo As Tunnel_DataInfo = SharedBLL.StationWo.callMethod("GetOneData", wayID, ringID, itemID)
-                Return lo
+                Return SharedBLL.StationWo.callMethod("GetOneData", wayID, ringID, itemID)
             Else
                 ' The DAL returns a list. One record is taken from it and then expanded.
                 Return ExpandProperty(GetSingleObjectFromList(myDal.GetOneData(wayID, ringID, itemID)))
@@ -38,8 +36,7 @@ Namespace BLL
         Public Function GetOneData(ByVal wayID As String, ByVal ringID As Integer, ByVal itemID As String, ByVal surveryDate As String) As Tunnel_DataInfo
             If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim lo As Tunnel_DataInfo = SharedBLL.StationWo.callMethod("GetOneData", wayID, ringID, itemID, surveryDate)
-                Return lo
+                Return SharedBLL.StationWo.callMethod("GetOneData", wayID, ringID, itemID, surveryDate)
             Else
                 Return ExpandProperty(GetSingleObjectFromList(myDal.GetOneData(wayID, ringID, itemID, surveryDate)))
             End If
@@ -48,8 +45,7 @@ Namespace BLL
         Public Function GetDataListByStartRingID(ByVal wayID As String, ByVal startRingID As Integer, ByVal endRingID As Integer) As List(Of Tunnel_DataInfo)
             If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim lo As List(Of Tunnel_DataInfo) = SharedBLL.StationWo.callMethod("GetDataListByStartRingID", wayID, startRingID, endRingID)
-                Return lo
+                Return SharedBLL.StationWo.callMethod("GetDataListByStartRingID", wayID, startRingID, endRingID)
             Else
                 Return ExpandListProperty(myDal.GetDataListByStartRingID(wayID, startRingID, endRingID))
             End If
@@ -62,8 +58,7 @@ Namespace BLL
         Public Function GetDataListByStartRingID(ByVal wayID As String, ByVal itemID As String, ByVal startRingID As Integer, ByVal endRingID As Integer) As List(Of Tunnel_DataInfo)
             If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim lo As List(Of Tunnel_DataInfo) = SharedBLL.StationWo.callMethod("GetDataListByStartRingID", wayID, itemID, startRingID, endRingID)
-                Return lo
+                Return SharedBLL.StationWo.callMethod("GetDataListByStartRingID", wayID, itemID, startRingID, endRingID)
             Else
                 Return ExpandListProperty(myDal.GetDataListByStartRingID(wayID, itemID, startRingID, endRingID))
             End If
@@ -71,8 +66,7 @@ Namespace BLL
         Public Function GetDataListByStartTime(ByVal wayID As String, ByVal startTime As String, ByVal endTime As String) As List(Of Tunnel_DataInfo)
             If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim lo As List(Of Tunnel_DataInfo) = SharedBLL.StationWo.callMethod("GetDataListByStartTime", wayID, startTime, endTime)
-                Return lo
+                Return SharedBLL.StationWo.callMethod("GetDataListByStartTime", wayID, startTime, endTime)
             Else
                 Return ExpandListProperty(myDal.GetDataListByStartTime(wayID, startTime, endTime))
             End If
@@ -85,7 +79,7 @@ Namespace BLL
         Public Sub DeleteRingDataByRingID(ByVal wayID As String, ByVal ringID As Integer)
             If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim lo = SharedBLL.StationWo.callMethod("DeleteRingDataByRingID", wayID, ringID)
+                SharedBLL.StationWo.callMethod("DeleteRingDataByRingID", wayID, ringID)
             Else
                 myDal.DeleteRingDataByRingID(wayID, ringID)
             End If
@@ -133,8 +127,7 @@ Namespace BLL
         Public Function Gettunnel_Data(ByVal id As Integer) As Tunnel_DataInfo
             If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim lo As Tunnel_DataInfo = SharedBLL.StationWo.callMethod("Gettunnel_Data", id)
-                Return lo
+                Return SharedBLL.StationWo.callMethod("Gettunnel_Data", id)
             Else
                 Return GetObjectByID(id)
             End If
@@ -143,8 +136,7 @@ Namespace BLL
         Public Function Gettunnel_Data(ByVal uniqueId As String) As Tunnel_DataInfo
             If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim lo As Tunnel_DataInfo = SharedBLL.StationWo.callMethod("Gettunnel_Data", uniqueId)
-                Return lo
+                Return SharedBLL.StationWo.callMethod("Gettunnel_Data", uniqueId)
             Else
                 Return GetObjectByID(uniqueId)
             End If
@@ -153,8 +145,7 @@ Namespace BLL
         Public Function Gettunnel_Data(ByVal uniqueId As Guid) As Tunnel_DataInfo
             If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim lo As Tunnel_DataInfo = SharedBLL.StationWo.callMethod("Gettunnel_Data", uniqueId)
-                Return lo
+                Return SharedBLL.StationWo.callMethod("Gettunnel_Data", uniqueId)
             Else
                 Return GetObjectByID(uniqueId)
             End If
@@ -163,8 +154,7 @@ Namespace BLL
         Public Function GetAlltunnel_Data() As List(Of Tunnel_DataInfo)
             If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim lo As List(Of Tunnel_DataInfo) = SharedBLL.StationWo.callMethod("GetAlltunnel_Data", Nothing)
-                Return lo
+                Return SharedBLL.StationWo.callMethod("GetAlltunnel_Data", Nothing)
             Else
                 Return GetAllObjects()
             End If

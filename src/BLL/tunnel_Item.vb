@@ -18,8 +18,7 @@ Namespace BLL
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
                 ' This query takes no argument, so Nothing is passed. The literal name must match
                 ' this method's name.
-                Dim lo As List(Of Tunnel_ItemInfo) = SharedBLL.StationWo.callMethod("GetAllItemList", Nothing)
-                Return lo
+                Return SharedBLL.StationWo.callMethod("GetAllItemList", Nothing)
             Else
                 ' On the local path, ExpandListProperty goes with an ExpandProperty that changes
                 ' nothing, so items come back as the DAL read them.
@@ -29,8 +28,7 @@ Namespace BLL
         Public Function GetImageItemList() As List(Of Tunnel_ItemInfo)
             If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim lo As List(Of Tunnel_ItemInfo) = SharedBLL.StationWo.callMethod("GetImageItemList", Nothing)
-                Return lo
+                Return SharedBLL.StationWo.callMethod("GetImageItemList", Nothing)
             Else
                 Return ExpandListProperty(myDal.GetImageItemList())
             End If
@@ -66,8 +64,7 @@ Namespace BLL
         Public Function Gettunnel_Item(ByVal id As Integer) As Tunnel_ItemInfo
             If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim lo As Tunnel_ItemInfo = SharedBLL.StationWo.callMethod("Gettunnel_Item", id)
-                Return lo
+                Return SharedBLL.StationWo.callMethod("Gettunnel_Item", id)
             Else
                 Return GetObjectByID(id)
             End If
@@ -76,8 +73,7 @@ Namespace BLL
         Public Function Gettunnel_Item(ByVal uniqueId As String) As Tunnel_ItemInfo
             If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim lo As Tunnel_ItemInfo = SharedBLL.StationWo.callMethod("Gettunnel_Item", uniqueId)
-                Return lo
+                Return SharedBLL.StationWo.callMethod("Gettunnel_Item", uniqueId)
             Else
                 Return GetObjectByID(uniqueId)
             End If
@@ -86,8 +82,7 @@ Namespace BLL
         Public Function Gettunnel_Item(ByVal uniqueId As Guid) As Tunnel_ItemInfo
             If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim lo As Tunnel_ItemInfo = SharedBLL.StationWo.callMethod("Gettunnel_Item", uniqueId)
-                Return lo
+                Return SharedBLL.StationWo.callMethod("Gettunnel_Item", uniqueId)
             Else
                 Return GetObjectByID(uniqueId)
             End If
@@ -96,8 +91,7 @@ Namespace BLL
         Public Function GetAlltunnel_Item() As List(Of Tunnel_ItemInfo)
             If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim lo As List(Of Tunnel_ItemInfo) = SharedBLL.StationWo.callMethod("GetAlltunnel_Item", Nothing)
-                Return lo
+                Return SharedBLL.StationWo.callMethod("GetAlltunnel_Item", Nothing)
             Else
                 Return GetAllObjects()
             End If
