@@ -17,8 +17,7 @@ Namespace BLL
                 ' assembly or mscorlib. The method name string must match the remote method
                 ' exactly.
                 StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim Obj As SurveryGroupInfo = CType(StationWo.callMethod("GetGroup", groupName, locateSurveryItemID), SurveryGroupInfo)
-                Return Obj
+                Return CType(StationWo.callMethod("GetGroup", groupName, locateSurveryItemID), SurveryGroupInfo)
             Else
                 Return ExpandProperty(myDal.GetGroup(groupName, locateSurveryItemID))
             End If
@@ -26,8 +25,7 @@ Namespace BLL
         Public Function GetGroupByGroupName(ByVal _LocateName As String, ByVal groupName As String) As SurveryGroupInfo
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim Obj As SurveryGroupInfo = CType(StationWo.callMethod("GetGroupByGroupName", _LocateName, groupName), SurveryGroupInfo)
-                Return Obj
+                Return CType(StationWo.callMethod("GetGroupByGroupName", _LocateName, groupName), SurveryGroupInfo)
             Else
                 Return ExpandProperty(myDal.GetGroupByGroupName(_LocateName, groupName))
             End If
@@ -35,8 +33,7 @@ Namespace BLL
         Public Function GetGroupByGroupID(ByVal surveryGroup As Guid) As SurveryGroupInfo
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim Obj As SurveryGroupInfo = CType(StationWo.callMethod("GetGroupByGroupID", surveryGroup), SurveryGroupInfo)
-                Return Obj
+                Return CType(StationWo.callMethod("GetGroupByGroupID", surveryGroup), SurveryGroupInfo)
             Else
                 Return ExpandProperty(myDal.GetGroupByGroupID(surveryGroup))
             End If
@@ -45,8 +42,7 @@ Namespace BLL
         Public Function GetGroupsByProjectName(ByVal projectName As String) As List(Of SurveryGroupInfo)
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." + Me.GetType.Name))
-                Dim Obj As List(Of SurveryGroupInfo) = CType(StationWo.callMethod("GetGroupsByProjectName", projectName), List(Of SurveryGroupInfo))
-                Return Obj
+                Return CType(StationWo.callMethod("GetGroupsByProjectName", projectName), List(Of SurveryGroupInfo))
             Else
                 Return ExpandListProperty(myDal.GetGroupsByProjectName(projectName))
             End If
@@ -54,8 +50,7 @@ Namespace BLL
         Public Function GetGroupsByProjectID(ByVal projectID As Guid) As List(Of SurveryGroupInfo)
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." + Me.GetType.Name))
-                Dim Obj As List(Of SurveryGroupInfo) = CType(StationWo.callMethod("GetGroupsByProjectID", projectID), List(Of SurveryGroupInfo))
-                Return Obj
+                Return CType(StationWo.callMethod("GetGroupsByProjectID", projectID), List(Of SurveryGroupInfo))
             Else
                 ' projectID is matched against the LocateSurveryItem field, the same lookup
                 ' GetGroupsByLocateSurveryItemID_String does with a string.
@@ -66,8 +61,7 @@ Namespace BLL
         Public Function GetBasicGroupsByProjectID(ByVal projectID As Guid) As List(Of SurveryGroupInfo)
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." + Me.GetType.Name))
-                Dim Obj As List(Of SurveryGroupInfo) = CType(StationWo.callMethod("GetBasicGroupsByProjectID", projectID), List(Of SurveryGroupInfo))
-                Return Obj
+                Return CType(StationWo.callMethod("GetBasicGroupsByProjectID", projectID), List(Of SurveryGroupInfo))
             Else
                 ' Returns unexpanded groups, so LocateSurveryItemEntity and AlertSetting are left
                 ' unfilled.
@@ -78,8 +72,7 @@ Namespace BLL
         Public Function GetGroupListByLocateSurveyItemID(ByVal LocateSurveyItemID As Guid) As List(Of SurveryGroupInfo)
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." + Me.GetType.Name))
-                Dim Obj As List(Of SurveryGroupInfo) = CType(StationWo.callMethod("GetGroupListByLocateSurveyItemID", LocateSurveyItemID), List(Of SurveryGroupInfo))
-                Return Obj
+                Return CType(StationWo.callMethod("GetGroupListByLocateSurveyItemID", LocateSurveyItemID), List(Of SurveryGroupInfo))
             Else
                 Return myDal.GetGroupListByLocateSurveyItemID(LocateSurveyItemID)
             End If
@@ -91,8 +84,7 @@ Namespace BLL
         Public Function GetGroupListByLocateSurveyItemID_Expanded(ByVal LocateSurveyItemID As Guid) As List(Of SurveryGroupInfo)
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." + Me.GetType.Name))
-                Dim Obj As List(Of SurveryGroupInfo) = CType(StationWo.callMethod("GetGroupListByLocateSurveyItemID_Expanded", LocateSurveyItemID), List(Of SurveryGroupInfo))
-                Return Obj
+                Return CType(StationWo.callMethod("GetGroupListByLocateSurveyItemID_Expanded", LocateSurveyItemID), List(Of SurveryGroupInfo))
             Else
                 Return ExpandListProperty(myDal.GetGroupListByLocateSurveyItemID(LocateSurveyItemID))
             End If
@@ -100,8 +92,7 @@ Namespace BLL
         Public Function GetGroupsByLocateSurveryItemID_String(ByVal LocateSurveryItem As String) As List(Of SurveryGroupInfo)
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." + Me.GetType.Name))
-                Dim Obj As List(Of SurveryGroupInfo) = CType(StationWo.callMethod("GetGroupsByLocateSurveryItemID_String", LocateSurveryItem), List(Of SurveryGroupInfo))
-                Return Obj
+                Return CType(StationWo.callMethod("GetGroupsByLocateSurveryItemID_String", LocateSurveryItem), List(Of SurveryGroupInfo))
             Else
                 Return ExpandListProperty(myDal.GetObjectByFieldName("LocateSurveryItem", LocateSurveryItem, "SurveryGroupName"))
             End If
@@ -145,8 +136,7 @@ Namespace BLL
         Public Function GetNotNullGroupByProjectName(ByVal projectName As String) As List(Of SurveryGroupInfo)
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." + Me.GetType.Name))
-                Dim Obj As List(Of SurveryGroupInfo) = CType(StationWo.callMethod("GetNotNullGroupByProjectName", projectName), List(Of SurveryGroupInfo))
-                Return Obj
+                Return CType(StationWo.callMethod("GetNotNullGroupByProjectName", projectName), List(Of SurveryGroupInfo))
             Else
                 Dim list As New List(Of SurveryGroupInfo)
                 ' When the table holds no groups at all, an empty list is returned rather than
@@ -166,8 +156,7 @@ Namespace BLL
         Public Function GetGroupByName(ByVal GroupName As String) As SurveryGroupInfo
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim Obj As SurveryGroupInfo = CType(StationWo.callMethod("GetGroupByName", GroupName), SurveryGroupInfo)
-                Return Obj
+                Return CType(StationWo.callMethod("GetGroupByName", GroupName), SurveryGroupInfo)
             Else
                 ' If several groups share the name, the first one the DAL returns is used. The
                 ' result is not expanded.
@@ -182,8 +171,7 @@ Namespace BLL
         Public Function GetGroupByLocateSurveryItemAndGroupName(ByVal projectId As Guid, ByVal mGroupName As String) As SurveryGroupInfo
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." + Me.GetType.Name))
-                Dim Obj As SurveryGroupInfo = CType(StationWo.callMethod("GetGroupByLocateSurveryItemAndGroupName", projectId, mGroupName), SurveryGroupInfo)
-                Return Obj
+                Return CType(StationWo.callMethod("GetGroupByLocateSurveryItemAndGroupName", projectId, mGroupName), SurveryGroupInfo)
             Else
                 ' Not expanded, unlike GetGroupByGroupName.
                 Return myDal.GetGroupByProjectIDAndGroupName(projectId, mGroupName)
@@ -200,8 +188,7 @@ Namespace BLL
         Public Function GetSurveryGroup(ByVal id As Integer) As SurveryGroupInfo
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim Obj As SurveryGroupInfo = CType(StationWo.callMethod("GetSurveryGroup", id), SurveryGroupInfo)
-                Return Obj
+                Return CType(StationWo.callMethod("GetSurveryGroup", id), SurveryGroupInfo)
             Else
                 Return MyBase.GetObjectByID(id)
             End If
@@ -210,8 +197,7 @@ Namespace BLL
         Public Function GetSurveryGroup(ByVal uniqueId As String) As SurveryGroupInfo
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim Obj As SurveryGroupInfo = CType(StationWo.callMethod("GetSurveryGroup", uniqueId), SurveryGroupInfo)
-                Return Obj
+                Return CType(StationWo.callMethod("GetSurveryGroup", uniqueId), SurveryGroupInfo)
             Else
                 Return MyBase.GetObjectByID(uniqueId)
             End If
@@ -220,8 +206,7 @@ Namespace BLL
         Public Function GetSurveryGroup(ByVal uniqueId As Guid) As SurveryGroupInfo
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim Obj As SurveryGroupInfo = CType(StationWo.callMethod("GetSurveryGroup", uniqueId), SurveryGroupInfo)
-                Return Obj
+                Return CType(StationWo.callMethod("GetSurveryGroup", uniqueId), SurveryGroupInfo)
             Else
                 ' Of the three GetSurveryGroup overloads, only the Guid overload expands the
                 ' result.
@@ -232,8 +217,7 @@ Namespace BLL
         Public Function GetAllSurveryGroup() As List(Of SurveryGroupInfo)
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-                Dim Obj As List(Of SurveryGroupInfo) = CType(StationWo.callMethod("GetAllSurveryGroup"), List(Of SurveryGroupInfo))
-                Return Obj
+                Return CType(StationWo.callMethod("GetAllSurveryGroup"), List(Of SurveryGroupInfo))
             Else
                 Return MyBase.GetAllObjects
             End If

@@ -17,8 +17,7 @@ Namespace BLL
         Public Function GetTunnelLocate() As List(Of SurveryLocateInfo)
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." + Me.GetType.Name))
-                Dim Obj As List(Of SurveryLocateInfo) = CType(StationWo.callMethod("GetTunnelLocate"), List(Of SurveryLocateInfo))
-                Return Obj
+                Return CType(StationWo.callMethod("GetTunnelLocate"), List(Of SurveryLocateInfo))
             Else
                 Return myDal.GetTunnelLocate
             End If
@@ -26,8 +25,7 @@ Namespace BLL
         Public Function GetNotTunnelLocate() As List(Of SurveryLocateInfo)
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." + Me.GetType.Name))
-                Dim Obj As List(Of SurveryLocateInfo) = CType(StationWo.callMethod("GetNotTunnelLocate"), List(Of SurveryLocateInfo))
-                Return Obj
+                Return CType(StationWo.callMethod("GetNotTunnelLocate"), List(Of SurveryLocateInfo))
             Else
                 Return myDal.GetNotTunnelLocate
             End If
@@ -35,8 +33,7 @@ Namespace BLL
         Public Function GetLocateByName(ByVal Name As String) As List(Of SurveryLocateInfo)
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." + Me.GetType.Name))
-                Dim Obj As List(Of SurveryLocateInfo) = CType(StationWo.callMethod("GetLocateByName", Name), List(Of SurveryLocateInfo))
-                Return Obj
+                Return CType(StationWo.callMethod("GetLocateByName", Name), List(Of SurveryLocateInfo))
             Else
                 ' The only method in this class whose local result goes through
                 ' ExpandListProperty. The others return the DAL or base objects unchanged.
@@ -51,8 +48,7 @@ Namespace BLL
             ' separate from GetAllSurveryLocate and GetAllObject.
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." + Me.GetType.Name))
-                Dim Obj As List(Of SurveryLocateInfo) = CType(StationWo.callMethod("GetBasicAllSurveryLocate"), List(Of SurveryLocateInfo))
-                Return Obj
+                Return CType(StationWo.callMethod("GetBasicAllSurveryLocate"), List(Of SurveryLocateInfo))
             Else
                 Return myDal.GetBasicAllSurveryLocate
             End If
@@ -60,8 +56,7 @@ Namespace BLL
         Public Function GetAllObject() As List(Of SurveryLocateInfo)
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." + Me.GetType.Name))
-                Dim Obj As List(Of SurveryLocateInfo) = CType(StationWo.callMethod("GetAllObject"), List(Of SurveryLocateInfo))
-                Return Obj
+                Return CType(StationWo.callMethod("GetAllObject"), List(Of SurveryLocateInfo))
             Else
                 ' Uses the base GetAllObjects, while GetAllSurveryLocate calls the DAL's own
                 ' method, so the two lists can differ.
@@ -109,8 +104,7 @@ Namespace BLL
             ' has to tell them apart by argument type.
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." + Me.GetType.Name))
-                Dim Obj As SurveryLocateInfo = CType(StationWo.callMethod("GetSurveryLocate", id), SurveryLocateInfo)
-                Return Obj
+                Return CType(StationWo.callMethod("GetSurveryLocate", id), SurveryLocateInfo)
             Else
                 Return MyBase.GetObjectByID(id)
             End If
@@ -122,8 +116,7 @@ Namespace BLL
         Public Function GetSurveryLocate(ByVal uniqueId As String) As SurveryLocateInfo
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." + Me.GetType.Name))
-                Dim Obj As SurveryLocateInfo = CType(StationWo.callMethod("GetSurveryLocate", uniqueId), SurveryLocateInfo)
-                Return Obj
+                Return CType(StationWo.callMethod("GetSurveryLocate", uniqueId), SurveryLocateInfo)
             Else
                 Return MyBase.GetObjectByID(uniqueId)
             End If
@@ -135,8 +128,7 @@ Namespace BLL
         Public Function GetSurveryLocate(ByVal uniqueId As Guid) As SurveryLocateInfo
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." + Me.GetType.Name))
-                Dim Obj As SurveryLocateInfo = CType(StationWo.callMethod("GetSurveryLocate", uniqueId), SurveryLocateInfo)
-                Return Obj
+                Return CType(StationWo.callMethod("GetSurveryLocate", uniqueId), SurveryLocateInfo)
             Else
                 Return MyBase.GetObjectByID(uniqueId)
             End If
@@ -148,8 +140,7 @@ Namespace BLL
         Public Function GetAllSurveryLocate() As List(Of SurveryLocateInfo)
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." + Me.GetType.Name))
-                Dim Obj As List(Of SurveryLocateInfo) = CType(StationWo.callMethod("GetAllSurveryLocate"), List(Of SurveryLocateInfo))
-                Return Obj
+                Return CType(StationWo.callMethod("GetAllSurveryLocate"), List(Of SurveryLocateInfo))
             Else
                 Return myDal.GetAllSurveryLocate
             End If

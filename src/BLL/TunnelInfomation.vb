@@ -21,7 +21,6 @@ Namespace BLL
             Return obj
         End Function
         Public Function GetTunnelInfomation(ByVal id As Integer) As TunnelInfomationInfo
-            Dim tmp As TunnelInfomationInfo
             ' LocalLogin "1" or "2" routes the call to the remote object. Any other value,
             ' including Nothing, reads the local database.
             If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
@@ -30,39 +29,32 @@ Namespace BLL
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." + Me.GetType().Name))
                 ' The method name string must match this member's name so the remote side
                 ' dispatches to the same overload.
-                tmp = SharedBLL.StationWo.callMethod("GetTunnelInfomation", id)
-                Return tmp
+                Return SharedBLL.StationWo.callMethod("GetTunnelInfomation", id)
             Else
                 Return MyBase.GetObjectByID(id)
             End If
         End Function
         Public Function GetTunnelInfomation(ByVal uniqueId As String) As TunnelInfomationInfo
-            Dim tmp As TunnelInfomationInfo
             If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." + Me.GetType().Name))
-                tmp = SharedBLL.StationWo.callMethod("GetTunnelInfomation", uniqueId)
-                Return tmp
+                Return SharedBLL.StationWo.callMethod("GetTunnelInfomation", uniqueId)
             Else
                 Return MyBase.GetObjectByID(uniqueId)
             End If
         End Function
         Public Function GetTunnelInfomation(ByVal uniqueId As Guid) As TunnelInfomationInfo
-            Dim tmp As TunnelInfomationInfo
             If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." + Me.GetType().Name))
-                tmp = SharedBLL.StationWo.callMethod("GetTunnelInfomation", uniqueId)
-                Return tmp
+                Return SharedBLL.StationWo.callMethod("GetTunnelInfomation", uniqueId)
             Else
                 Return MyBase.GetObjectByID(uniqueId)
             End If
         End Function
         Public Function GetAllTunnelInfomation() As List(Of TunnelInfomationInfo)
-            Dim tmp As List(Of TunnelInfomationInfo)
             If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." + Me.GetType().Name))
                 ' Nothing is passed as the argument because this method takes no parameters.
-                tmp = SharedBLL.StationWo.callMethod("GetAllTunnelInfomation", Nothing)
-                Return tmp
+                Return SharedBLL.StationWo.callMethod("GetAllTunnelInfomation", Nothing)
             Else
                 Return MyBase.GetAllObjects()
             End If
