@@ -14,9 +14,7 @@ Namespace BLL
                 Dim result As Object = SharedBLL.StationWo.callMethod("GetDigLineName")
                 Return DirectCast(result, List(Of String))
             Else
-                ' The constructors always supply a StationDAL.DAL.ShieldRing, so this cast holds
-                ' for objects built through them.
-                Return DirectCast(myDal, StationDAL.DAL.ShieldRing).GetDigLineName()
+                Return myDal.GetDigLineName()
             End If
         End Function
         ''' <summary>
@@ -28,7 +26,7 @@ Namespace BLL
                 Dim result As Object = SharedBLL.StationWo.callMethod("GetShieldRingData", digLineName)
                 Return DirectCast(result, DataTable)
             Else
-                Return DirectCast(myDal, StationDAL.DAL.ShieldRing).GetShieldRingData(digLineName)
+                Return myDal.GetShieldRingData(digLineName)
             End If
         End Function
         Public Function GetShieldRingDataByLineAndTime(ByVal digLineName As String, ByVal time As DateTime) As List(Of ShieldRingInfo)
@@ -43,7 +41,7 @@ Namespace BLL
             Else
                 ' The local DAL method is named GetShieldRingDataByLineAndName, not ByLineAndTime.
                 ' It still takes the DateTime unchanged.
-                Return DirectCast(myDal, StationDAL.DAL.ShieldRing).GetShieldRingDataByLineAndName(digLineName, time)
+                Return myDal.GetShieldRingDataByLineAndName(digLineName, time)
             End If
         End Function
         ''' <summary>

@@ -12,10 +12,9 @@ Public Class SurveryPoint
             SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType().Name))
             Return CType(SharedBLL.StationWo.callMethod("GetPointsByGroupID", New Object() {groupID}), List(Of Model.SurveryPointInfo))
         Else
-            Dim w As DAL.SurveryPoint = myDal
             ' This returns the DAL result without expansion, while GetPointByGroup fills group and
             ' alert data.
-            Return w.GetPointsByGroupID(groupID)
+            Return myDal.GetPointsByGroupID(groupID)
         End If
 
     End Function
@@ -27,8 +26,7 @@ Public Class SurveryPoint
             ' CInt turns a Nothing reply into 0, so an empty reply reads as zero points.
             Return CInt(SharedBLL.StationWo.callMethod("GetPointsCountByGroupID", New Object() {groupID}))
         Else
-            Dim w As DAL.SurveryPoint = myDal
-            Return w.GetPointsCountByGroupID(groupID)
+            Return myDal.GetPointsCountByGroupID(groupID)
         End If
 
 
@@ -40,8 +38,7 @@ Public Class SurveryPoint
             SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType().Name))
             Return CType(SharedBLL.StationWo.callMethod("GetPointById", New Object() {pointId}), Model.SurveryPointInfo)
         Else
-            Dim w As DAL.SurveryPoint = myDal
-            Return w.GetPointById(pointId)
+            Return myDal.GetPointById(pointId)
         End If
 
     End Function
@@ -53,8 +50,7 @@ Public Class SurveryPoint
             ' GetPointByLocateNameAndPointName.
             Return CType(SharedBLL.StationWo.callMethod("GetPoint", New Object() {locateName, pointName}), Model.SurveryPointInfo)
         Else
-            Dim w As DAL.SurveryPoint = myDal
-            Return w.GetPointByLocateNameAndPointName(locateName, pointName)
+            Return myDal.GetPointByLocateNameAndPointName(locateName, pointName)
         End If
     End Function
 
@@ -64,10 +60,9 @@ Public Class SurveryPoint
             SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType().Name))
             Return CType(SharedBLL.StationWo.callMethod("GetPointByProjectID", New Object() {projectGUID}), List(Of Model.SurveryPointInfo))
         Else
-            Dim w As DAL.SurveryPoint = myDal
             ' Every point is expanded, which costs two extra lookups per grouped point. For 50
             ' points that is up to 100 more queries.
-            Return ExpandListProperty(w.GetPointByProjectID(projectGUID))
+            Return ExpandListProperty(myDal.GetPointByProjectID(projectGUID))
         End If
 
 
@@ -83,10 +78,9 @@ Public Class SurveryPoint
             Return CType(SharedBLL.StationWo.callMethod("GetPointByProjectIDfast", New Object() {projectGUID}), List(Of Model.SurveryPointInfo))
         Else
 
-            Dim w As DAL.SurveryPoint = myDal
             ' Unlike GetPointByProjectID, this skips ExpandListProperty, so SurveryGroupEntity and
             ' AlertSetting stay unfilled on each point.
-            Return w.GetPointByProjectID(projectGUID)
+            Return myDal.GetPointByProjectID(projectGUID)
 
         End If
 
@@ -100,10 +94,9 @@ Public Class SurveryPoint
             SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType().Name))
             Return CType(SharedBLL.StationWo.callMethod("GetPointByGroup", New Object() {groupID}), List(Of Model.SurveryPointInfo))
         Else
-            Dim w As DAL.SurveryPoint = myDal
             ' The column names are passed as strings, so renaming a column breaks this only at run
             ' time.
-            Return ExpandListProperty(w.GetObjectByFieldName("SurveryGroup", groupID, "SurveryPointName"))
+            Return ExpandListProperty(myDal.GetObjectByFieldName("SurveryGroup", groupID, "SurveryPointName"))
         End If
     End Function
 
