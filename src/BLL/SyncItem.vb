@@ -58,9 +58,8 @@ Public Class SyncItem
     Public Sub UpdateTime(ByVal serverClassName As String, ByVal DateTimeStr As String)
         If LocalLogin = "1" Or LocalLogin = "2" Then
             SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-            Dim result As Object
             ' The remote result is not used. The call is made only for its effect.
-            result = SharedBLL.StationWo.callMethod("UpdateTime", New Object() {serverClassName, DateTimeStr})
+            SharedBLL.StationWo.callMethod("UpdateTime", New Object() {serverClassName, DateTimeStr})
         Else
             myDal.UpdateTime(serverClassName, DateTimeStr)
         End If

@@ -14,8 +14,7 @@ Public Class SyncRows
     Public Sub AddSyncRow(ByVal itemID As Guid, ByVal tableName As String, ByVal opType As Integer)
         If LocalLogin = "1" Or LocalLogin = "2" Then
             SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-            Dim result As Object
-            result = SharedBLL.StationWo.callMethod("AddSyncRow", New Object() {itemID, tableName, opType})
+            SharedBLL.StationWo.callMethod("AddSyncRow", New Object() {itemID, tableName, opType})
         Else
             Dim sr As SyncRowsInfo = GetSyncRowByPKValue(itemID)
 
@@ -89,9 +88,8 @@ Public Class SyncRows
     Public Overloads Sub ClearData()
         If LocalLogin = "1" Or LocalLogin = "2" Then
             SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
-            Dim result As Object
             ' The remote result is discarded. Locally the DAL clears the data.
-            result = SharedBLL.StationWo.callMethod("ClearData", Nothing)
+            SharedBLL.StationWo.callMethod("ClearData", Nothing)
         Else
             myDal.ClearData()
         End If
