@@ -35,8 +35,8 @@ Namespace BLL
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
                 ' Only this method serializes an argument before the remote call. The DateTime
                 ' goes over as a byte array, so the remote side receives bytes, not a DateTime.
-                Dim t As Byte() = SharedBLL.Serializer(time)
-                Dim result As Object = SharedBLL.StationWo.callMethod("GetShieldRingDataByLineAndTime", digLineName, t)
+                Dim timeBytes As Byte() = SharedBLL.Serializer(time)
+                Dim result As Object = SharedBLL.StationWo.callMethod("GetShieldRingDataByLineAndTime", digLineName, timeBytes)
                 Return DirectCast(result, List(Of ShieldRingInfo))
             Else
                 ' The local DAL method is named GetShieldRingDataByLineAndName, not ByLineAndTime.

@@ -59,10 +59,10 @@ Namespace BLL
                 ' The DateTime is sent as a byte array from Serializer, while the Guid goes
                 ' unconverted. The remote method must therefore expect bytes in the second
                 ' position.
-                Dim para1() As Byte = Serializer(time)
+                Dim timeBytes() As Byte = Serializer(time)
                 ' CType turns a Nothing reply into Nothing. A reply of any other type throws
                 ' InvalidCastException instead of returning partial data.
-                Return CType(StationWo.callMethod("GetDataByTimeAndGroup", {GroupID, para1}), List(Of StationDAL.Model.SurveryDataInfo))
+                Return CType(StationWo.callMethod("GetDataByTimeAndGroup", {GroupID, timeBytes}), List(Of StationDAL.Model.SurveryDataInfo))
             Else
 
                 ' Only the local path runs the result through ExpandListProperty. The remote path
@@ -87,8 +87,8 @@ Namespace BLL
 
                 ' The whole DateTime array becomes one byte array, so the remote side receives two
                 ' arguments whatever the number of times.
-                Dim para1() As Byte = Serializer(times)
-                Return CType(StationWo.callMethod("GetDataByTimesAndGroup", {GroupID, para1}), Dictionary(Of String, Dictionary(Of String, String)))
+                Dim timesBytes() As Byte = Serializer(times)
+                Return CType(StationWo.callMethod("GetDataByTimesAndGroup", {GroupID, timesBytes}), Dictionary(Of String, Dictionary(Of String, String)))
 
             Else
                 ' Local results are returned without ExpandListProperty, as the DAL builds them.
@@ -108,10 +108,10 @@ Namespace BLL
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType().Name))
 
-                Dim para1() As Byte = Serializer(time)
+                Dim timeBytes() As Byte = Serializer(time)
                 ' The remote reply is cast straight to a single entity. The local path below
                 ' builds it from a list instead.
-                Return CType(StationWo.callMethod("GetDataByTimeAndPoint", {PointID, para1}), StationDAL.Model.SurveryDataInfo)
+                Return CType(StationWo.callMethod("GetDataByTimeAndPoint", {PointID, timeBytes}), StationDAL.Model.SurveryDataInfo)
 
             Else
                 ' The DAL returns a list, and GetSingleObjectFromList reduces it to the single
@@ -131,10 +131,10 @@ Namespace BLL
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType().Name))
 
-                Dim para1() As Byte = Serializer(times)
+                Dim timesBytes() As Byte = Serializer(times)
                 ' The array of times is serialized into one byte array. The PointID goes
                 ' unconverted.
-                Return CType(StationWo.callMethod("GetDataByTimesAndPoint", {PointID, para1}), Dictionary(Of String, String))
+                Return CType(StationWo.callMethod("GetDataByTimesAndPoint", {PointID, timesBytes}), Dictionary(Of String, String))
 
             Else
                 Return myDal.GetDataByTimesAndPoint(PointID, times)
@@ -280,8 +280,8 @@ Namespace BLL
 
                 ' The SurveryTimeInfo entity is serialized into bytes and sent as the only
                 ' argument.
-                Dim para1() As Byte = Serializer(Time)
-                Return CType(StationWo.callMethod("GetALLPointAndValueByTime", {para1}), Dictionary(Of String, String))
+                Dim timeBytes() As Byte = Serializer(Time)
+                Return CType(StationWo.callMethod("GetALLPointAndValueByTime", {timeBytes}), Dictionary(Of String, String))
 
             Else
                 Return myDal.GetALLPointAndValueByTime(Time)
@@ -536,8 +536,8 @@ Namespace BLL
 
                 ' The LocateSurveryItemInfo entity is serialized into bytes, and the time Guid
                 ' goes unconverted. The same layout is used by the two project methods below.
-                Dim para1() As Byte = Serializer(locatItem)
-                Return CType(StationWo.callMethod("GetProjectALLPointAndData", {para1, time}), DataTable)
+                Dim itemBytes() As Byte = Serializer(locatItem)
+                Return CType(StationWo.callMethod("GetProjectALLPointAndData", {itemBytes, time}), DataTable)
             Else
                 Return myDal.GetProjectALLPointAndData(locatItem, time)
             End If
@@ -556,8 +556,8 @@ Namespace BLL
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType().Name))
 
-                Dim para1() As Byte = Serializer(LocateSurveryItem)
-                Return CType(StationWo.callMethod("GetProjectALLPointAndDataForDataInput", {para1, timeID}), DataTable)
+                Dim itemBytes() As Byte = Serializer(LocateSurveryItem)
+                Return CType(StationWo.callMethod("GetProjectALLPointAndDataForDataInput", {itemBytes, timeID}), DataTable)
             Else
                 Return myDal.GetProjectALLPointAndDataForDataInput(LocateSurveryItem, timeID)
             End If
@@ -573,8 +573,8 @@ Namespace BLL
             If LocalLogin = "1" Or LocalLogin = "2" Then
                 StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType().Name))
 
-                Dim para1() As Byte = Serializer(LocateSurveryItem)
-                Return CType(StationWo.callMethod("GetSurveryPointAndSurveryDataAndSurveryTime", {para1, timeID}), DataTable)
+                Dim itemBytes() As Byte = Serializer(LocateSurveryItem)
+                Return CType(StationWo.callMethod("GetSurveryPointAndSurveryDataAndSurveryTime", {itemBytes, timeID}), DataTable)
             Else
                 Return myDal.GetSurveryPointAndSurveryDataAndSurveryTime(LocateSurveryItem, timeID)
             End If

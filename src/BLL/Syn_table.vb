@@ -30,11 +30,11 @@ Namespace BLL
                 result = SharedBLL.StationWo.callMethod("ServerLocalTime", Nothing)
                 Return result
             Else
-                Dim x As Byte()
+                Dim tablenameBytes As Byte()
                 ' A Nothing list falls back to the parameterless call. Otherwise the list is sent
                 ' as the byte array from Serializer, not as the ArrayList.
-                x = Serializer(tablename)
-                result = SharedBLL.StationWo.callMethod("ServerLocalTime", New Object() {x})
+                tablenameBytes = Serializer(tablename)
+                result = SharedBLL.StationWo.callMethod("ServerLocalTime", New Object() {tablenameBytes})
                 Return result
             End If
 
