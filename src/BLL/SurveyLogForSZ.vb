@@ -82,7 +82,7 @@ Namespace BLL
         End Sub
 
         ''' <summary>
-        ''' myDal keeps this connection string, and the SurveryTime lookups in the partial file
+        ''' myDal keeps this connection string, and the SurveryTime lookups above
         ''' reuse it.
         ''' </summary>
         Public Sub New(cnnString As String)
