@@ -214,13 +214,13 @@ Namespace BLL
         Dim flagTicks As Int64 = 0
         Dim ticks As Int64 = 0
         Public Function GetTicks() As Int64
-            Dim strticks As String = Now.ToString("yyMMddHHmmssfff")
-            Dim the_ticks As Int64 = CLng(strticks)
-            If (the_ticks <= ticks) Then
+            Dim strTicks As String = Now.ToString("yyMMddHHmmssfff")
+            Dim nowTicks As Int64 = CLng(strTicks)
+            If (nowTicks <= ticks) Then
                 ticks = ticks + 1
             Else
-                flagTicks = the_ticks
-                ticks = the_ticks
+                flagTicks = nowTicks
+                ticks = nowTicks
             End If
             Return ticks
         End Function
