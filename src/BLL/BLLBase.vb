@@ -20,15 +20,15 @@ Namespace BLL
                 Dim byt() As Byte = SharedBLL.Serializer(obj)
                 Dim result As Object = SharedBLL.StationWo.callMethod("Add", byt)
                 If Not result Is Nothing Then
-                    Dim field As System.Reflection.PropertyInfo = result.GetType().GetProperty("SurveryTimeID")
-                    If Not field Is Nothing Then
-                        Dim fieldValue As Object = field.GetValue(result, Nothing)
-                        field.SetValue(obj, fieldValue, Nothing)
+                    Dim timeIdProperty As System.Reflection.PropertyInfo = result.GetType().GetProperty("SurveryTimeID")
+                    If Not timeIdProperty Is Nothing Then
+                        Dim fieldValue As Object = timeIdProperty.GetValue(result, Nothing)
+                        timeIdProperty.SetValue(obj, fieldValue, Nothing)
                     End If
-                    Dim field2 As System.Reflection.PropertyInfo = result.GetType().GetProperty("ID")
-                    If Not field2 Is Nothing Then
-                        Dim fieldValue As Object = field2.GetValue(result, Nothing)
-                        field2.SetValue(obj, fieldValue, Nothing)
+                    Dim idProperty As System.Reflection.PropertyInfo = result.GetType().GetProperty("ID")
+                    If Not idProperty Is Nothing Then
+                        Dim fieldValue As Object = idProperty.GetValue(result, Nothing)
+                        idProperty.SetValue(obj, fieldValue, Nothing)
                     End If
                 End If
                 Return obj
@@ -273,14 +273,14 @@ Namespace BLL
                     Continue For
                 End If
                 Dim field As System.Reflection.PropertyInfo = item.GetType().GetProperty(myDal.TablePKFieldName)
-                Dim fieldSecnd As System.Reflection.PropertyInfo = item.GetType().GetProperty(pkName)
+                Dim fieldSecond As System.Reflection.PropertyInfo = item.GetType().GetProperty(pkName)
                 If (field Is Nothing) Then
                     Continue For
                 End If
                 Try
                     Dim idField As String = field.GetValue(item, Nothing).ToString()
-                    If (fieldSecnd IsNot Nothing) Then
-                        fieldValue = fieldSecnd.GetValue(item, Nothing).ToString()
+                    If (fieldSecond IsNot Nothing) Then
+                        fieldValue = fieldSecond.GetValue(item, Nothing).ToString()
                     End If
                     If idField Is Nothing Or idField = "" Then
                         If Me.call_mode = 1 Then
@@ -305,18 +305,18 @@ Namespace BLL
                         Else
                             ''添加
                             ''更新
-                            Dim list2 As List(Of T)
+                            Dim existingList As List(Of T)
                             If (fieldValue = String.Empty) Then
-                                list2 = Me.GetObjectByCondition(myDal.TablePKFieldName & "=@PKValue", New SqlClient.SqlParameter() {New SqlClient.SqlParameter("@PKValue", idField)})
+                                existingList = Me.GetObjectByCondition(myDal.TablePKFieldName & "=@PKValue", New SqlClient.SqlParameter() {New SqlClient.SqlParameter("@PKValue", idField)})
                             Else
-                                list2 = Me.GetObjectByCondition(myDal.TablePKFieldName & "=@PKValue And " & pkName & "=@SecondPKValue", New SqlClient.SqlParameter() {New SqlClient.SqlParameter("@PKValue", idField), New SqlClient.SqlParameter("@SecondPKValue", fieldValue)})
+                                existingList = Me.GetObjectByCondition(myDal.TablePKFieldName & "=@PKValue And " & pkName & "=@SecondPKValue", New SqlClient.SqlParameter() {New SqlClient.SqlParameter("@PKValue", idField), New SqlClient.SqlParameter("@SecondPKValue", fieldValue)})
                             End If
 
-                            Dim is_Exsit As Boolean = False
-                            If Not list2 Is Nothing And list2.Count > 0 Then
-                                is_Exsit = True
+                            Dim exists As Boolean = False
+                            If Not existingList Is Nothing And existingList.Count > 0 Then
+                                exists = True
                             End If
-                            If is_Exsit Then ''存在
+                            If exists Then ''存在
                                 Me.Update(item)
                             Else                   ''不存在
                                 Me.Add(item)
