@@ -44,7 +44,7 @@ Namespace BLL
             If (SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2") Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType().Name))
                 Dim byt() As Byte = SharedBLL.Serializer(obj)
-                Dim result As Object = SharedBLL.StationWo.callMethod("Delete", byt)
+                SharedBLL.StationWo.callMethod("Delete", byt)
             Else
                 ClearCache()
                 Me.AfterDelete(obj)
@@ -56,7 +56,7 @@ Namespace BLL
             If (SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2") Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType().Name))
                 Dim byt() As Byte = SharedBLL.Serializer(obj)
-                Dim result As Object = SharedBLL.StationWo.callMethod("Update", byt)
+                SharedBLL.StationWo.callMethod("Update", byt)
             Else
                 MyBase.Update(obj)
                 ClearCache()
@@ -170,7 +170,7 @@ Namespace BLL
         Public Sub UpdateFreshInfo(ByVal _type As Integer, ByVal obj As T)
             If (SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2") Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType().Name))
-                Dim result As Object = SharedBLL.StationWo.callMethod("UpdateFreshInfo", _type, obj)
+                SharedBLL.StationWo.callMethod("UpdateFreshInfo", _type, obj)
             Else
                 Dim field As System.Reflection.PropertyInfo = obj.GetType().GetProperty(myDal.TablePKFieldName)
                 If (field Is Nothing) Then
@@ -198,7 +198,7 @@ Namespace BLL
         Public Sub UpdataSyn_Table()
             If (SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2") Then
                 SharedBLL.StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType().Name))
-                Dim result As Object = SharedBLL.StationWo.callMethod("UpdataSyn_Table")
+                SharedBLL.StationWo.callMethod("UpdataSyn_Table")
             Else
                 If (Me.call_mode = 1) Then
                     Return
