@@ -254,9 +254,9 @@ Public Class LocateSurveryItem
     ''' callers must use the returned object rather than obj.
     ''' </summary>
     Protected Overrides Function ExpandProperty(ByVal obj As StationDAL.Model.LocateSurveryItemInfo) As StationDAL.Model.LocateSurveryItemInfo
-        Dim LocalLogin As Boolean = SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2"
+        Dim isRemote As Boolean = SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2"
 
-        If LocalLogin Then
+        If isRemote Then
             SharedBLL.StationWo.setType(System.Type.GetType("StationDAL.BLL." & Me.GetType().Name))
             Dim serializer() As Byte = SharedBLL.Serializer(obj)
             Dim newObj As Object = SharedBLL.StationWo.callMethod("ExpandProperty", serializer)
