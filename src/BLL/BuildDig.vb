@@ -92,8 +92,8 @@ Public Class BuildDig
             StationWo.setType(Type.GetType("StationDAL.BLL." & Me.GetType.Name))
             ' Only EndDate is serialized to bytes; StartDate is sent as a Date, so the remote
             ' method must accept this mixed argument list.
-            Dim SoapEndDate As Byte() = Serializer(EndDate)
-            Return StationWo.callMethod("GetDatabetweenTime", New Object() {StartDate, SoapEndDate})
+            Dim endDateBytes As Byte() = Serializer(EndDate)
+            Return StationWo.callMethod("GetDatabetweenTime", New Object() {StartDate, endDateBytes})
         Else
             Return Me.myDal.GetDatabetweenTime(StartDate, EndDate)
         End If

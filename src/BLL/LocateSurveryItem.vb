@@ -258,8 +258,8 @@ Public Class LocateSurveryItem
 
         If isRemote Then
             SharedBLL.StationWo.setType(System.Type.GetType("StationDAL.BLL." & Me.GetType().Name))
-            Dim serializer() As Byte = SharedBLL.Serializer(obj)
-            Dim newObj As Object = SharedBLL.StationWo.callMethod("ExpandProperty", serializer)
+            Dim byt() As Byte = SharedBLL.Serializer(obj)
+            Dim newObj As Object = SharedBLL.StationWo.callMethod("ExpandProperty", byt)
             Dim entityObj As LocateSurveryItemInfo = CType(newObj, LocateSurveryItemInfo)
             Return entityObj
         Else

@@ -111,8 +111,8 @@ Public Class MineByPeople
             SharedBLL.StationWo.setType(System.Type.GetType("StationDAL.BLL." & Me.GetType().Name))
             ' The Date travels as the byte array from SharedBLL.Serializer, not as a Date, so the
             ' remote GetAllByTimeDESC has to take bytes.
-            Dim serializer() As Byte = SharedBLL.Serializer(Time)
-            Dim obj As Object = SharedBLL.StationWo.callMethod("GetAllByTimeDESC", serializer)
+            Dim timeBytes() As Byte = SharedBLL.Serializer(Time)
+            Dim obj As Object = SharedBLL.StationWo.callMethod("GetAllByTimeDESC", timeBytes)
             Dim localObj As List(Of MineByPeopleInfo) = CType(obj, List(Of MineByPeopleInfo))
             Return localObj
         End If
@@ -126,10 +126,10 @@ Public Class MineByPeople
     Public Function GetAllByBlockAndTimeDESC(ByVal BlockID As Integer, ByVal Time As Date) As List(Of MineByPeopleInfo)
         If SharedBLL.LocalLogin = "1" Or SharedBLL.LocalLogin = "2" Then
             SharedBLL.StationWo.setType(System.Type.GetType("StationDAL.BLL." & Me.GetType().Name))
-            Dim serializer() As Byte = SharedBLL.Serializer(Time)
+            Dim timeBytes() As Byte = SharedBLL.Serializer(Time)
             ' Arguments go in this order: BlockID as a plain Integer, then Time as serialized
             ' bytes.
-            Dim obj As Object = SharedBLL.StationWo.callMethod("GetAllByBlockAndTimeDESC", BlockID, serializer)
+            Dim obj As Object = SharedBLL.StationWo.callMethod("GetAllByBlockAndTimeDESC", BlockID, timeBytes)
             Dim localObj As List(Of MineByPeopleInfo) = CType(obj, List(Of MineByPeopleInfo))
             Return localObj
         End If
