@@ -24,9 +24,7 @@ Namespace BLL
                 ' passed back as Nothing.
                 Return DirectCast(result, List(Of String))
             Else
-                ' The constructors always supply a StationDAL.DAL.ProjectBasicInfo, so this cast
-                ' holds for objects built through them.
-                Return DirectCast(myDal, StationDAL.DAL.ProjectBasicInfo).GetGroupNameList_Distinct()
+                Return myDal.GetGroupNameList_Distinct()
             End If
         End Function
         Public Function GetGroupItemListByGroupName(ByVal mGroupName As String) As DataTable
@@ -35,7 +33,7 @@ Namespace BLL
                 Dim result As Object = SharedBLL.StationWo.callMethod("GetGroupItemListByGroupName", mGroupName)
                 Return DirectCast(result, DataTable)
             Else
-                Return DirectCast(myDal, StationDAL.DAL.ProjectBasicInfo).GetGroupItemListByGroupName(mGroupName)
+                Return myDal.GetGroupItemListByGroupName(mGroupName)
             End If
         End Function
         Public Function GetSectionListForDiggingProgressInfo(ByVal mPartialSectionName As String) As Dictionary(Of String, Dictionary(Of String, Object))
@@ -44,7 +42,7 @@ Namespace BLL
                 Dim result As Object = SharedBLL.StationWo.callMethod("GetSectionListForDiggingProgressInfo", mPartialSectionName)
                 Return DirectCast(result, Dictionary(Of String, Dictionary(Of String, Object)))
             Else
-                Return DirectCast(myDal, StationDAL.DAL.ProjectBasicInfo).GetSectionListForDiggingProgressInfo(mPartialSectionName)
+                Return myDal.GetSectionListForDiggingProgressInfo(mPartialSectionName)
             End If
         End Function
         Public Function IsRemoteHasRecord(ByVal mCNNString As String) As Boolean
@@ -54,7 +52,7 @@ Namespace BLL
                 ' CBool turns a Nothing result into False instead of throwing.
                 Return CBool(result)
             Else
-                Return DirectCast(myDal, StationDAL.DAL.ProjectBasicInfo).IsRemoteHasRecord(mCNNString)
+                Return myDal.IsRemoteHasRecord(mCNNString)
             End If
         End Function
         Public Function GetHoleWidth() As List(Of String)
@@ -63,7 +61,7 @@ Namespace BLL
                 Dim result As Object = SharedBLL.StationWo.callMethod("GetHoleWidth")
                 Return DirectCast(result, List(Of String))
             Else
-                Return DirectCast(myDal, StationDAL.DAL.ProjectBasicInfo).GetHoleWidth()
+                Return myDal.GetHoleWidth()
             End If
         End Function
 
@@ -81,7 +79,7 @@ Namespace BLL
                 Dim result As Object = SharedBLL.StationWo.callMethod("GetAllData")
                 Return DirectCast(result, System.Collections.Generic.List(Of StationDAL.Model.ProjectBasicInfoInfo))
             Else
-                Return DirectCast(myDal, StationDAL.DAL.ProjectBasicInfo).GetAllData()
+                Return myDal.GetAllData()
             End If
         End Function
 
