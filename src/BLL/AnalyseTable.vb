@@ -67,7 +67,7 @@ Namespace BLL
         End Function
 
         Overloads Sub Add(ByVal obj As AnalyseTableInfo)
-            obj = MyBase.Add(obj)
+            MyBase.Add(obj)
         End Sub
 
 #End Region
