@@ -459,13 +459,13 @@ Namespace BLL
                     ' its previous value. While that is still 0, the next access logs in again.
                     Return _stationWo
                 End If
-                ' Compared in ticks, the same unit as inteval.
+                ' Compared in ticks, the same unit as interval.
                 Dim dt As DateTime = DateTime.Now
                 Dim curtime As Long = dt.Ticks
-                ' Logs in again when more than inteval ticks have passed since the last timed
+                ' Logs in again when more than interval ticks have passed since the last timed
                 ' login, or when DataBase has changed since the client was last pointed at a site.
                 ' Both conditions are checked on every access.
-                If ((curtime - _statime) > inteval Or _stationWo.siteDatabase <> DataBase) Then
+                If ((curtime - _statime) > interval Or _stationWo.siteDatabase <> DataBase) Then
                     _stationWo.login(UserName, Pwd)
                     _stationWo.siteDatabase = DataBase
                     _statime = curtime
@@ -525,7 +525,7 @@ Namespace BLL
         ''' There are 10,000,000 ticks per second, so 12,000,000,000 ticks is 1,200 seconds, or 20
         ''' minutes between forced logins.
         ''' </summary>
-        Private Shared inteval As Long = 12000000000 'ticks for 20 minites
+        Private Shared interval As Long = 12000000000 'ticks for 20 minites
 
         Public Shared Property IP As String
             Get
