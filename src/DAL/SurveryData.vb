@@ -925,13 +925,13 @@ Namespace DAL
             ' raised by one instead, so two calls in one millisecond give N and N+1 and a third
             ' gives N+2, until the clock passes the last value. The state lives in instance
             ' fields, so the values only increase within one instance.
-            Dim str As String = Now.ToString("yyMMddHHmmssfff")
-            Dim rq As Int64 = CType(str, Int64)
-            If rq <= ticks Then
+            Dim strTicks As String = Now.ToString("yyMMddHHmmssfff")
+            Dim nowTicks As Int64 = CType(strTicks, Int64)
+            If nowTicks <= ticks Then
                 ticks += 1
             Else
-                flagTicks = rq
-                ticks = rq
+                flagTicks = nowTicks
+                ticks = nowTicks
             End If
             Return ticks
         End Function

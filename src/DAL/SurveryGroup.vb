@@ -220,15 +220,15 @@ Namespace DAL
         Dim flagTicks As Long = 0
         Dim ticks As Long = 0
         Public Function GetTicks() As Long
-            Dim sNow As String = Now.ToString("yyMMddHHmmssfff")
-            Dim i As Long = CType(sNow, Long)
-            If i <= ticks Then
+            Dim strTicks As String = Now.ToString("yyMMddHHmmssfff")
+            Dim nowTicks As Long = CType(strTicks, Long)
+            If nowTicks <= ticks Then
                 ticks = ticks + 1
                 Return ticks
             Else
-                flagTicks = i
-                ticks = i
-                Return i
+                flagTicks = nowTicks
+                ticks = nowTicks
+                Return nowTicks
             End If
         End Function
 #Region "构造函数"

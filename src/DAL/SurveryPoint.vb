@@ -355,13 +355,13 @@ Public Class SurveryPoint
     ''' </summary>
     Public Function GetTicks() As Long Implements ISurveryPoint.GetTicks
         Dim strTicks As String = Now.ToString("yyMMddHHmmssfff")
-        Dim start As Long = CLng(strTicks)
+        Dim nowTicks As Long = CLng(strTicks)
 
-        If start <= ticks Then
+        If nowTicks <= ticks Then
             ticks = ticks + 1
         Else
-            flagTicks = start
-            ticks = start
+            flagTicks = nowTicks
+            ticks = nowTicks
         End If
 
         Return ticks

@@ -142,13 +142,13 @@ Public Class exlDataSetting
     ''' N+1, until the clock passes the last value.
     ''' </summary>
     Public Function GetTicks() As Long
-        Dim tmpTicks As String = DateAndTime.Now.ToString("yyMMddHHmmssfff")
-        Dim tmpSecond As Long = CLng(tmpTicks)
-        If tmpSecond <= ticks Then
+        Dim strTicks As String = DateAndTime.Now.ToString("yyMMddHHmmssfff")
+        Dim nowTicks As Long = CLng(strTicks)
+        If nowTicks <= ticks Then
             ticks = ticks + 1
         Else
-            flagTicks = tmpSecond
-            ticks = tmpSecond
+            flagTicks = nowTicks
+            ticks = nowTicks
         End If
         Return ticks
     End Function
