@@ -20,12 +20,12 @@ Namespace DAL
         Public Function GetLayerIDList(ByVal LayerID As Integer) As List(Of AdminBlockInfo) Implements IDAL.IAdminBlock.GetLayerIDList
             Dim ds As DataSet
             Dim sql As String
-            Dim prams() As SqlClient.SqlParameter
+            Dim params() As SqlClient.SqlParameter
             sql = "SELECT * FROM dbo.AdminBlock WHERE LayerID=@LayerID"
 
             ' The layer value is sent as a parameter, never spliced into the SQL text.
-            prams = {New SqlClient.SqlParameter("@LayerID", LayerID)}
-            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, prams)
+            params = {New SqlClient.SqlParameter("@LayerID", LayerID)}
+            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, params)
             Return ConvertTableToObject(ds.Tables(0))
         End Function
         ''' <summary>
@@ -35,11 +35,11 @@ Namespace DAL
         Public Function GetLayerIDAndBlockID(ByVal LayerID As Integer, ByVal BlockID As Integer) As List(Of AdminBlockInfo) Implements IDAL.IAdminBlock.GetLayerIDAndBlockID
             Dim ds As DataSet
             Dim sql As String
-            Dim prams() As SqlClient.SqlParameter
+            Dim params() As SqlClient.SqlParameter
             sql = "SELECT * FROM dbo.AdminBlock WHERE LayerID=@LayerID AND BlockID=@BlockID"
 
-            prams = {New SqlClient.SqlParameter("@LayerID", LayerID), New SqlClient.SqlParameter("@BlockID", BlockID)}
-            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, prams)
+            params = {New SqlClient.SqlParameter("@LayerID", LayerID), New SqlClient.SqlParameter("@BlockID", BlockID)}
+            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, params)
             Return ConvertTableToObject(ds.Tables(0))
         End Function
     End Class

@@ -19,12 +19,12 @@ Namespace DAL
         Public Function GetLayerIDList(ByVal LayerID As Integer) As List(Of AdminUnderPropInfo) Implements IDAL.IAdminUnderProp.GetLayerIDList
             Dim ds As DataSet
             Dim sql As String
-            Dim prams() As SqlClient.SqlParameter
+            Dim params() As SqlClient.SqlParameter
             sql = "SELECT * FROM dbo.AdminUnderProp WHERE LayerID=@LayerID"
 
             ' The layer value goes in as a parameter rather than into the SQL text.
-            prams = {New SqlClient.SqlParameter("@LayerID", LayerID)}
-            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, prams)
+            params = {New SqlClient.SqlParameter("@LayerID", LayerID)}
+            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, params)
             Return ConvertTableToObject(ds.Tables(0))
         End Function
         ''' <summary>
@@ -34,11 +34,11 @@ Namespace DAL
         Public Function GetLayerIDAndUnderPropID(ByVal LayerID As Integer, ByVal UnderPropID As Integer) As List(Of AdminUnderPropInfo) Implements IDAL.IAdminUnderProp.GetLayerIDAndUnderPropID
             Dim ds As DataSet
             Dim sql As String
-            Dim prams() As SqlClient.SqlParameter
+            Dim params() As SqlClient.SqlParameter
             sql = "SELECT * FROM dbo.AdminUnderProp WHERE LayerID=@LayerID and UnderPropID=@UnderPropID"
 
-            prams = {New SqlClient.SqlParameter("@LayerID", LayerID), New SqlClient.SqlParameter("@UnderPropID", UnderPropID)}
-            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, prams)
+            params = {New SqlClient.SqlParameter("@LayerID", LayerID), New SqlClient.SqlParameter("@UnderPropID", UnderPropID)}
+            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, params)
             Return ConvertTableToObject(ds.Tables(0))
         End Function
     End Class

@@ -21,11 +21,11 @@ Namespace DAL
         Public Function getcountbyAlertId(ByVal aid As Guid) As Boolean Implements IDAL.IAlertSetting.getcountbyAlertId
             Dim ds As DataSet
             Dim sql As String
-            Dim prams() As SqlClient.SqlParameter
+            Dim params() As SqlClient.SqlParameter
             sql = "SELECT (SELECT count(*) FROM dbo.LocateSurveryItem AS a where a.AlertSettingID = @aid) + (SELECT count(*) FROM dbo.SurveryGroup AS b where b.AlertSettingID =  @aid)"
 
-            prams = {New SqlClient.SqlParameter("@aid", aid)}
-            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, prams)
+            params = {New SqlClient.SqlParameter("@aid", aid)}
+            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, params)
             If ds.Tables(0).Rows.Count > 0 Then
                 ' The count is read as text and converted implicitly to Double before the
                 ' comparison.

@@ -31,15 +31,15 @@ Namespace DAL
         Public Function GetAnalyseTablebyweekNum(ByVal weekNum As String) As List(Of AnalyseTableInfo) Implements IAnalyseTable.GetAnalyseTablebyweekNum
             Dim ds As DataSet
             Dim sql As String
-            Dim prams() As SqlClient.SqlParameter
+            Dim params() As SqlClient.SqlParameter
 
             ' FreshType<'2' OR FreshType>'2' excludes rows whose FreshType is '2', and also rows
             ' where it is NULL, since both comparisons are unknown for NULL. At most one row is
             ' returned.
             sql = "SELECT TOP 1 * FROM AnalyseTable WHERE WeekNum=@WeekNum AND (FreshType<'2' OR FreshType>'2')"
 
-            prams = {New SqlClient.SqlParameter("@WeekNum", weekNum)}
-            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, prams)
+            params = {New SqlClient.SqlParameter("@WeekNum", weekNum)}
+            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, params)
             Return Me.ConvertTableToObject(ds.Tables(0))
         End Function
         ''' <summary>
@@ -49,14 +49,14 @@ Namespace DAL
         Public Function GetLastAnalyseTablebyReportWrite(ByVal ReportWrite As String) As List(Of AnalyseTableInfo) Implements IAnalyseTable.GetLastAnalyseTablebyReportWrite
             Dim ds As DataSet
             Dim sql As String
-            Dim prams() As SqlClient.SqlParameter
+            Dim params() As SqlClient.SqlParameter
 
             ' The row with the latest StartTime for this writer wins. The list holds at most one
             ' item.
             sql = "SELECT TOP 1 * FROM AnalyseTable WHERE ReportWrite=@ReportWrite ORDER BY StartTime DESC"
 
-            prams = {New SqlClient.SqlParameter("@ReportWrite", ReportWrite)}
-            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, prams)
+            params = {New SqlClient.SqlParameter("@ReportWrite", ReportWrite)}
+            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, params)
             Return Me.ConvertTableToObject(ds.Tables(0))
         End Function
 
@@ -66,14 +66,14 @@ Namespace DAL
         Public Function GetProjectLeader(ByVal ReportWrite As String) As List(Of AnalyseTableInfo) Implements IAnalyseTable.GetProjectLeader
             Dim ds As DataSet
             Dim sql As String
-            Dim prams() As SqlClient.SqlParameter
+            Dim params() As SqlClient.SqlParameter
 
             ' Sorting by ProjectLeader puts equal leaders next to each other, which the loop below
             ' depends on.
             sql = "SELECT * FROM AnalyseTable WHERE ReportWrite=@ReportWrite ORDER BY ProjectLeader"
 
-            prams = {New SqlClient.SqlParameter("@ReportWrite", ReportWrite)}
-            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, prams)
+            params = {New SqlClient.SqlParameter("@ReportWrite", ReportWrite)}
+            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, params)
             Dim dbAT As List(Of AnalyseTableInfo) = Me.ConvertTableToObject(ds.Tables(0))
             Dim dbATresult As New List(Of AnalyseTableInfo)()
             Dim templeader As String = "" '初始leader为空

@@ -19,12 +19,12 @@ Namespace DAL
         Public Function GetSustain(ByVal sustainName As String) As BolsterInfoInfo Implements IDAL.IBolsterInfo.GetSustain
             Dim ds As DataSet
             Dim sql As String
-            Dim prams() As SqlClient.SqlParameter
+            Dim params() As SqlClient.SqlParameter
 
             sql = "SELECT Top 1 * FROM BolsterInfo Where BolsterName=@BolsterName AND (freshtype<'2' OR freshtype>'2')"
 
-            prams = {New SqlClient.SqlParameter("@BolsterName", sustainName)}
-            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, prams)
+            params = {New SqlClient.SqlParameter("@BolsterName", sustainName)}
+            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, params)
 
             If ds.Tables(0).Rows.Count > 0 Then
                 ' Only the first converted row is returned, even if the table holds more.

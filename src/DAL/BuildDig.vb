@@ -19,25 +19,25 @@ Namespace DAL
         Public Function GetStatusIDList(ByVal StatusID As String) As List(Of BuildDigInfo) Implements IDAL.IBuildDig.GetStatusIDList
             Dim ds As DataSet
             Dim sql As String
-            Dim prams() As SqlClient.SqlParameter
+            Dim params() As SqlClient.SqlParameter
             sql = "SELECT * FROM dbo.buildDig WHERE BuildStatus=@BuildStatus ORDER BY BID,EndDate"
 
-            prams = {New SqlClient.SqlParameter("@BuildStatus", StatusID)}
-            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, prams)
+            params = {New SqlClient.SqlParameter("@BuildStatus", StatusID)}
+            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, params)
             Return ConvertTableToObject(ds.Tables(0))
         End Function
 
         Public Function GetDatabetweenTime(ByVal StartDate As DateTime, ByVal EndDate As DateTime) As List(Of BuildDigInfo) Implements IDAL.IBuildDig.GetDatabetweenTime
             Dim ds As DataSet
             Dim sql As String
-            Dim prams() As SqlClient.SqlParameter
+            Dim params() As SqlClient.SqlParameter
             ' Only records lying fully inside the window are returned. With a window of day 1 to
             ' day 10, a record from day 3 to day 12 is excluded. Rows with NULL StartDate or
             ' EndDate never match.
             sql = "SELECT * FROM dbo.buildDig WHERE StartDate>=@StartDate and EndDate<=@EndDate ORDER BY BID,EndDate"
 
-            prams = {New SqlClient.SqlParameter("@StartDate", StartDate), New SqlClient.SqlParameter("@EndDate", EndDate)}
-            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, prams)
+            params = {New SqlClient.SqlParameter("@StartDate", StartDate), New SqlClient.SqlParameter("@EndDate", EndDate)}
+            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, params)
             Return ConvertTableToObject(ds.Tables(0))
         End Function
 

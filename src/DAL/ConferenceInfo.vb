@@ -22,26 +22,26 @@ Namespace DAL
         Public Function GetConference(ByVal conferenceID As String) As List(Of ConferenceInfoInfo) Implements IConferenceInfo.GetConference
             Dim ds As DataSet
             Dim sql As String
-            Dim prams() As SqlClient.SqlParameter
+            Dim params() As SqlClient.SqlParameter
 
             sql = "SELECT TOP 1 * FROM [ConferenceInfo] WHERE [ConferenceInfoID]=@ConferenceInfoID"
 
-            prams = {New SqlClient.SqlParameter("@ConferenceInfoID", conferenceID)}
-            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, prams)
+            params = {New SqlClient.SqlParameter("@ConferenceInfoID", conferenceID)}
+            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, params)
             Return ConvertTableToObject(ds.Tables(0))
         End Function
 
         Public Function GetConferenceInfoInfobyNum(ByVal conferenceNum As String) As List(Of ConferenceInfoInfo) Implements IConferenceInfo.GetConferenceInfoInfobyNum
             Dim ds As DataSet
             Dim sql As String
-            Dim prams() As SqlClient.SqlParameter
+            Dim params() As SqlClient.SqlParameter
 
             ' Returns every meeting with this number, excluding rows whose FreshType is '2' or
             ' NULL.
             sql = "SELECT * FROM [ConferenceInfo] WHERE [ConferenceNum]=@ConferenceNum AND (FreshType<'2' OR FreshType>'2')"
 
-            prams = {New SqlClient.SqlParameter("@ConferenceNum", conferenceNum)}
-            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, prams)
+            params = {New SqlClient.SqlParameter("@ConferenceNum", conferenceNum)}
+            ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, params)
             Return ConvertTableToObject(ds.Tables(0))
         End Function
     End Class

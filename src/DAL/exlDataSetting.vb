@@ -126,8 +126,8 @@ Public Class exlDataSetting
     Public Sub SetSycTable(ByVal tablename As String)
         Dim sql As String
         sql = "update Syn_table set LocalTime = @Time where TableName = @tablename"
-        Dim paramters As SqlParameter() = New SqlParameter() {New SqlParameter("@Time", GetTicks), New SqlParameter("@tablename", tablename)}
-        SqlHelper.ExecuteNonQuery(Me.connectionString, CommandType.Text, sql, paramters)
+        Dim parameters As SqlParameter() = New SqlParameter() {New SqlParameter("@Time", GetTicks), New SqlParameter("@tablename", tablename)}
+        SqlHelper.ExecuteNonQuery(Me.connectionString, CommandType.Text, sql, parameters)
     End Sub
 
     ''' <summary>
