@@ -581,9 +581,9 @@ Namespace DAL
                 strSql &= " (SELECT SurveryDataID,SurveryPointDecimalValue,SurveryPointID FROM dbo.SurveryData WHERE SurveryTimeID=@SurveryTimeID AND (FreshType < 2 OR FreshType > 2)) AS c"
                 strSql &= " ON p.SurveryPointID = c.SurveryPointID  ORDER BY p.SurveryPointName"
                 Dim p() As SqlParameter = {New SqlParameter("@SurveryGroup", groupID), New SqlParameter("@SurveryTimeID", timeID)}
-                Dim ds As DataTable = Nothing
-                ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, strSql, p).Tables(0)
-                Return ds
+                Dim dt As DataTable = Nothing
+                dt = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, strSql, p).Tables(0)
+                Return dt
             Catch ex As Exception
                 Return Nothing
             End Try
@@ -632,9 +632,9 @@ Namespace DAL
                 strSql &= " (SELECT SurveryDataID,SurveryPointDecimalValue,SurveryPointID FROM dbo.SurveryData WHERE SurveryTimeID=@SurveryTimeID AND (FreshType < 2 OR FreshType > 2) ) AS c"
                 strSql &= " ON p.SurveryPointID = c.SurveryPointID  ORDER BY p.SurveryPointName"
                 Dim p() As SqlParameter = {New SqlParameter("@LocateSurveryItem", LocateSurveryItem.LocateSurveryItem), New SqlParameter("@SurveryTimeID", timeID)}
-                Dim ds As DataTable
-                ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, strSql, p).Tables(0)
-                Return ds
+                Dim dt As DataTable
+                dt = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, strSql, p).Tables(0)
+                Return dt
             Catch ex As Exception
                 Return Nothing
             End Try
@@ -692,9 +692,9 @@ Namespace DAL
                 strSql &= " (SELECT SurveryDataID,SurveryPointDecimalValue,SurveryPointID,FreshType FROM dbo.SurveryData WHERE SurveryTimeID=@SurveryTimeID) AS c"
                 strSql &= " ON p.SurveryPointID = c.SurveryPointID  ORDER BY p.SurveryPointName"
                 Dim p() As SqlParameter = {New SqlParameter("@LocateSurveryItem", LocateSurveryItem.LocateSurveryItem), New SqlParameter("@SurveryTimeID", timeID)}
-                Dim ds As DataTable
-                ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, strSql, p).Tables(0)
-                Return ds
+                Dim dt As DataTable
+                dt = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, strSql, p).Tables(0)
+                Return dt
             Catch ex As Exception
                 Return Nothing
             End Try
@@ -723,9 +723,9 @@ Namespace DAL
                 ' @id is always bound. With flag 5 the text does not reference it, which SQL
                 ' Server accepts.
                 Dim p() As SqlParameter = {New SqlParameter("@id", id), New SqlParameter("@startTime", startTime), New SqlParameter("@endTime", endTime)}
-                Dim ds As DataTable
-                ds = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, strSql, p).Tables(0)
-                Return ds
+                Dim dt As DataTable
+                dt = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, strSql, p).Tables(0)
+                Return dt
             Catch ex As Exception
                 Return Nothing
             End Try
