@@ -29,8 +29,8 @@ Namespace DAL
             If ds.Tables(0).Rows.Count > 0 Then
                 ' The count is read as text and converted implicitly to Double before the
                 ' comparison.
-                Dim i As Double = ds.Tables(0).Rows(0).Item(0).ToString()
-                If i > 0 Then
+                Dim count As Double = ds.Tables(0).Rows(0).Item(0).ToString()
+                If count > 0 Then
                     Return True
                 Else
                     Return False

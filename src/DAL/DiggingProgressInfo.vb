@@ -171,11 +171,11 @@ Public Class DiggingProgressInfo
 
         ' Each entry holds a DateAndTime value. Each one runs its own UPDATE with no shared
         ' transaction, so a failure partway keeps the earlier updates.
-        For Each id As String In mRecTimeList
+        For Each recTime As String In mRecTimeList
             'update the table
             Dim sql As String = "UPDATE DiggingProgressInfo SET FreshType=2 WHERE (FreshType < 2 OR FreshType > 2) AND DateAndTime=@DateAndTime AND SectionName=@SectionName AND FieldName=@FieldName"
             Dim paras As SqlParameter() = {
-                                          New SqlParameter("@DateAndTime", id),
+                                          New SqlParameter("@DateAndTime", recTime),
                                           New SqlParameter("@SectionName", mSectionName),
                                           New SqlParameter("@FieldName", mFieldName)
                                           }

@@ -84,7 +84,7 @@ Public Class ProjectBasicInfo
             Dim ds As DataSet = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, parameters)
             Dim GroupDictionary As New Dictionary(Of String, Dictionary(Of String, Object))
             Dim KeyValueDictionary As New Dictionary(Of String, Object)
-            Dim strGroupNameSection, strGroupName, strKeyValue As String
+            Dim strGroupNameSection, strGroupName, strFieldName As String
             ' The first row seeds the current group. With no rows this throws, and the Catch
             ' returns an empty dictionary.
             strGroupNameSection = ds.Tables(0).Rows(0).Item("GroupName").ToString
@@ -94,13 +94,13 @@ Public Class ProjectBasicInfo
                 strGroupName = dr.Item("GroupName").ToString
 
                 If strGroupName = strGroupNameSection Then
-                    strKeyValue = dr.Item("FieldName").ToString()
+                    strFieldName = dr.Item("FieldName").ToString()
 
 
                     ' Within a group the first KeyValue for a FieldName wins, and later duplicates
                     ' are skipped.
-                    If Not KeyValueDictionary.ContainsKey(strKeyValue) Then
-                        KeyValueDictionary.Add(strKeyValue, dr.Item("KeyValue"))
+                    If Not KeyValueDictionary.ContainsKey(strFieldName) Then
+                        KeyValueDictionary.Add(strFieldName, dr.Item("KeyValue"))
                     End If
                 Else
                     ' Stores the finished group before starting the next. If a group name reached
@@ -109,11 +109,11 @@ Public Class ProjectBasicInfo
                     GroupDictionary.Add(strGroupNameSection, KeyValueDictionary)
                     strGroupNameSection = dr.Item("GroupName").ToString
                     KeyValueDictionary = New Dictionary(Of String, Object)
-                    strKeyValue = dr.Item("FieldName").ToString()
+                    strFieldName = dr.Item("FieldName").ToString()
 
 
-                    If Not KeyValueDictionary.ContainsKey(strKeyValue) Then
-                        KeyValueDictionary.Add(strKeyValue, dr.Item("KeyValue"))
+                    If Not KeyValueDictionary.ContainsKey(strFieldName) Then
+                        KeyValueDictionary.Add(strFieldName, dr.Item("KeyValue"))
                     End If
                 End If
 
@@ -130,8 +130,8 @@ Public Class ProjectBasicInfo
             Return GroupDictionary
         Catch ex As Exception
             ' Any failure gives an empty dictionary, the same result as having no data.
-            Dim Dictionarypro As New Dictionary(Of String, Dictionary(Of String, Object))
-            Return Dictionarypro
+            Dim emptyDictionary As New Dictionary(Of String, Dictionary(Of String, Object))
+            Return emptyDictionary
         End Try
 
     End Function

@@ -46,15 +46,15 @@ Public Class Syn_table
         If IsNothing(tablename) Then
             sql = "select LocalTime,tablename from Syn_table"
         Else
-            Dim item As String = ""
+            Dim paramNames As String = ""
             For i As Integer = 0 To tablename.Count - 1
-                item = item & "@tablename" & i.ToString & ","
+                paramNames = paramNames & "@tablename" & i.ToString & ","
                 params.Add(New SqlParameter("@tablename" & i.ToString, tablename(i).ToString))
             Next
             ' This drops the trailing comma. An empty list matches no row; pass Nothing instead to
             ' read all rows.
-            item = If(item = "", "NULL", item.Remove(item.Length - 1))
-            sql = "select LocalTime,tablename from Syn_table where tablename in (" & item & ")"
+            paramNames = If(paramNames = "", "NULL", paramNames.Remove(paramNames.Length - 1))
+            sql = "select LocalTime,tablename from Syn_table where tablename in (" & paramNames & ")"
         End If
 
         ds = SqlHelper.ExecuteDataset(connectionString, CommandType.Text, sql, params.ToArray())
@@ -85,13 +85,13 @@ Public Class Syn_table
         If IsNothing(tablename) Then
             sql = "select receiveservertime,tablename from Syn_table"
         Else
-            Dim item As String = ""
+            Dim paramNames As String = ""
             For i As Integer = 0 To tablename.Count - 1
-                item = item & "@tablename" & i.ToString & ","
+                paramNames = paramNames & "@tablename" & i.ToString & ","
                 params.Add(New SqlParameter("@tablename" & i.ToString, tablename(i).ToString))
             Next
-            item = If(item = "", "NULL", item.Remove(item.Length - 1))
-            sql = "select receiveservertime,tablename from Syn_table where tablename in (" & item & ")"
+            paramNames = If(paramNames = "", "NULL", paramNames.Remove(paramNames.Length - 1))
+            sql = "select receiveservertime,tablename from Syn_table where tablename in (" & paramNames & ")"
         End If
 
         ds = SqlHelper.ExecuteDataset(connstring, CommandType.Text, sql, params.ToArray())
