@@ -180,7 +180,6 @@ Public Class LocateSurveryItem
         Dim sql As String = " SELECT TOP 1 LocateSurveryItem , DetailledName FROM dbo.LocateSurveryItem  "
         sql &= " WHERE DetailledName=@DetailledName AND (FreshType<2 OR FreshType>2)"
         Dim para() As SqlParameter = {New SqlParameter("@DetailledName", Name)}
-        dt = Nothing
         dt = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, para).Tables(0)
         If (Not dt Is Nothing AndAlso dt.Rows.Count > 0) Then
             Return Me.ConvertTableToObject(dt)(0)
@@ -202,7 +201,6 @@ Public Class LocateSurveryItem
         Dim sql As String = " SELECT  LocateSurveryItem , DetailledName FROM dbo.LocateSurveryItem  "
         sql &= " WHERE (FreshType<2 OR FreshType>2)"
 
-        dt = Nothing
         dt = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql).Tables(0)
 
         ' Returns Nothing, not an empty dictionary, when there are no rows.

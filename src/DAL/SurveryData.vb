@@ -581,7 +581,7 @@ Namespace DAL
                 strSql &= " (SELECT SurveryDataID,SurveryPointDecimalValue,SurveryPointID FROM dbo.SurveryData WHERE SurveryTimeID=@SurveryTimeID AND (FreshType < 2 OR FreshType > 2)) AS c"
                 strSql &= " ON p.SurveryPointID = c.SurveryPointID  ORDER BY p.SurveryPointName"
                 Dim p() As SqlParameter = {New SqlParameter("@SurveryGroup", groupID), New SqlParameter("@SurveryTimeID", timeID)}
-                Dim dt As DataTable = Nothing
+                Dim dt As DataTable
                 dt = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, strSql, p).Tables(0)
                 Return dt
             Catch ex As Exception
@@ -598,7 +598,7 @@ Namespace DAL
             Dim strSql As String
             strSql = " SELECT SurveryDataID FROM SurveryData WHERE SurveryPointID=@SurveryPointID AND SurveryTimeID=@SurveryTimeID AND FreshType <> 2"
             Dim p() As SqlParameter = {New SqlParameter("@SurveryPointID", pointId), New SqlParameter("@SurveryTimeID", timeID)}
-            Dim dt As DataTable = Nothing
+            Dim dt As DataTable
             dt = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, strSql, p).Tables(0)
             If (dt.Rows.Count > 0) Then
                 Dim sdi As New Model.SurveryDataInfo()

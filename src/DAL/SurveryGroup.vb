@@ -155,12 +155,11 @@ Namespace DAL
 
         Public Function deleteGroupAndAlert(AlertSettingID As String) As Integer Implements ISurveryGroup.deleteGroupAndAlert
             Dim sSql As String
-            Dim iRst As Integer
             Dim paras As SqlParameter()
 
             sSql = "update AlertSetting set FreshType=2,FreshTime = @FreshTime where AlertSettingID =@AlertSettingID"
             paras = New SqlParameter() {New SqlParameter("@AlertSettingID", "{" + AlertSettingID.Trim + "}"), New SqlParameter("@FreshTime", GetTicks())}
-            iRst = SqlHelper.ExecuteNonQuery(connectionString, CommandType.Text, sSql, paras)
+            SqlHelper.ExecuteNonQuery(connectionString, CommandType.Text, sSql, paras)
             sSql = "update SurveryGroup set FreshType=2,FreshTime = @FreshTime where AlertSettingID =@AlertSettingID"
             paras = New SqlParameter() {New SqlParameter("@AlertSettingID", "{" + AlertSettingID.Trim + "}"), New SqlParameter("@FreshTime", GetTicks())}
             Return SqlHelper.ExecuteNonQuery(connectionString, CommandType.Text, sSql, paras)
@@ -192,7 +191,6 @@ Namespace DAL
 
         Public Function updateGroupAndAlert(SurveryGroupName As String, LocateSurveryItem As String, SurveryGroupInitialDepth As Double, SurveryGroupInterval As Double, AlertSettingName As String, UpperLimitAlertValue As Double, LowerLimitAlertValue As Double, UpperLimitPreAlertValue As Double, LowerLimitPreAlertValue As Double, AlertSettingID As String) As Integer Implements ISurveryGroup.updateGroupAndAlert
             Dim sSql As String
-            Dim iRst As Integer
             Dim paras As SqlParameter()
 
             sSql = " update  AlertSetting set AlertSettingName=@AlertSettingName,UpperLimitAlertValue=@UpperLimitAlertValue,LowerLimitAlertValue=@LowerLimitAlertValue,UpperLimitPreAlertValue=@UpperLimitPreAlertValue,LowerLimitPreAlertValue=@LowerLimitPreAlertValue,FreshType = 1,FreshTime = @FreshTime where AlertSettingID =@AlertSettingID"
@@ -205,7 +203,7 @@ Namespace DAL
                 New SqlParameter("@AlertSettingID", If(AlertSettingID, "")),
                 New SqlParameter("@FreshTime", GetTicks)
             }
-            iRst = SqlHelper.ExecuteNonQuery(connectionString, CommandType.Text, sSql, paras)
+            SqlHelper.ExecuteNonQuery(connectionString, CommandType.Text, sSql, paras)
             sSql = " update SurveryGroup set SurveryGroupName=@SurveryGroupName,LocateSurveryItem=@LocateSurveryItem,SurveryGroupInitialDepth=@SurveryGroupInitialDepth, SurveryGroupInterval=@SurveryGroupInterval,FreshType = 1,FreshTime = @FreshTime where AlertSettingID =@AlertSettingID"
             paras = New SqlParameter() {
                 New SqlParameter("@SurveryGroupName", If(SurveryGroupName, "")),
