@@ -20,7 +20,7 @@ Public Class InspectMemo
     ''' still listed.
     ''' </summary>
     Public Function GetHostComp() As System.Collections.Generic.List(Of String) Implements IDAL.IInspectMemo.GetHostComp
-        Dim sql As String = String.Format("SELECT DISTINCT HostComp FROM [InspectMemo] ")
+        Dim sql As String = "SELECT DISTINCT HostComp FROM [InspectMemo] "
         Dim ds As DataSet = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql)
         Dim lst As New List(Of String)
         For Each row As DataRow In ds.Tables(0).Rows
@@ -36,7 +36,7 @@ Public Class InspectMemo
     ''' is not fixed.
     ''' </summary>
     Public Function GetRecieveComp() As System.Collections.Generic.List(Of String) Implements IDAL.IInspectMemo.GetRecieveComp
-        Dim sql As String = String.Format("SELECT DISTINCT RecieveComp FROM [InspectMemo]")
+        Dim sql As String = "SELECT DISTINCT RecieveComp FROM [InspectMemo]"
         Dim ds As DataSet = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql)
         Dim lst As New List(Of String)
         For Each row As DataRow In ds.Tables(0).Rows

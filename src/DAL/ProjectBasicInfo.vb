@@ -144,7 +144,6 @@ Public Class ProjectBasicInfo
         ' DISTINCT lists each width value once, even when several rows hold it.
         Dim sql As String = "Select DISTINCT KeyValue From dbo.ProjectBasicInfo As a"
         sql &= " Where a.FieldName = '基坑宽度' And a.FreshType <> 2 "
-        sql = String.Format(sql)
         Dim ds As DataSet = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql)
         Dim mResultList As New List(Of String)
         For Each dr As DataRow In ds.Tables(0).Rows

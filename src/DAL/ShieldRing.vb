@@ -16,7 +16,6 @@ Public Class ShieldRing
     Public Function GetDigLineName() As List(Of String) Implements IDAL.IShieldRing.GetDigLineName
         Dim sql As String = "Select DISTINCT KeyValue From dbo.ProjectBasicInfo As a"
         sql &= " Where a.FieldName = '掘进线路名称' And a.FreshType <> 2 "
-        sql = String.Format(sql)
         Dim ds As DataSet = SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql)
         Dim mResultList As New List(Of String)
         For Each dr As DataRow In ds.Tables(0).Rows
@@ -53,7 +52,7 @@ Public Class ShieldRing
         For Each row As DataRow In ds.Tables(0).Rows
             Dim dr As DataRow = dt.NewRow
             ' CDate throws on a NULL sDate, so one such row stops the whole call.
-            dr("日期") = CDate(row(1)).ToString("yyyy-MM-dd HH:mm:ss").ToString
+            dr("日期") = CDate(row(1)).ToString("yyyy-MM-dd HH:mm:ss")
             dr("完成环数") = row(4)
             dr("切口环号") = row(5)
             dr("切口测点") = row(6)

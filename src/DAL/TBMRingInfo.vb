@@ -37,9 +37,8 @@ Public Class TBMRingInfo
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function GetAllRings() As List(Of TBMRingInfoInfo) Implements ITBMRingInfo.GetAllRings
-        ' String.Format with no arguments returns the text unchanged. Rings come back with the
-        ' newest StartTime first.
-        Dim sql As String = String.Format("SELECT * FROM [TBMRingInfo] ORDER BY StartTime DESC")
+        ' Rings come back with the newest StartTime first.
+        Dim sql As String = "SELECT * FROM [TBMRingInfo] ORDER BY StartTime DESC"
         Dim dataset As DataSet = SqlHelper.ExecuteDataset(connectionString, CommandType.Text, sql)
         Return Me.ConvertTableToObject(dataset.Tables(0))
     End Function
