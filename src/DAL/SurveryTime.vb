@@ -263,12 +263,12 @@ Namespace DAL
                     Dim ds As DataSet = Helper.SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql, parameters)
                     Return ConvertTableToObject(ds.Tables(0))
                 End If
-                Dim sql1 As String = " SELECT a.SurveryTime , a.SurveryTimeID FROM dbo.SurveryTime AS a, dbo.SurveyLog AS b "
-                sql1 = sql1 & " WHERE a.SurveryTimeID = b.SurveryTimeID AND (b.InspectSide = @locateName or b.InspectSide is null) AND (b.freshtype<2 OR b.freshtype>2)"
-                sql1 = sql1 & " ORDER BY a.SurveryTime DESC"
-                Dim parameters1 As SqlClient.SqlParameter() = {New SqlClient.SqlParameter("@locateName", locateName)}
-                Dim ds1 As DataSet = Helper.SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql1, parameters1)
-                Return ConvertTableToObject(ds1.Tables(0))
+                Dim sqlAll As String = " SELECT a.SurveryTime , a.SurveryTimeID FROM dbo.SurveryTime AS a, dbo.SurveyLog AS b "
+                sqlAll = sqlAll & " WHERE a.SurveryTimeID = b.SurveryTimeID AND (b.InspectSide = @locateName or b.InspectSide is null) AND (b.freshtype<2 OR b.freshtype>2)"
+                sqlAll = sqlAll & " ORDER BY a.SurveryTime DESC"
+                Dim parametersAll As SqlClient.SqlParameter() = {New SqlClient.SqlParameter("@locateName", locateName)}
+                Dim dsAll As DataSet = Helper.SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sqlAll, parametersAll)
+                Return ConvertTableToObject(dsAll.Tables(0))
             Else
                 If count > 0 Then
                     Dim sql As String = " SELECT TOP {0} a.SurveryTime , a.SurveryTimeID FROM dbo.SurveryTime AS a, dbo.SurveyLog AS b "
@@ -278,11 +278,11 @@ Namespace DAL
                     Dim ds As DataSet = Helper.SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql)
                     Return ConvertTableToObject(ds.Tables(0))
                 End If
-                Dim sql1 As String = " SELECT a.SurveryTime , a.SurveryTimeID FROM dbo.SurveryTime AS a, dbo.SurveyLog AS b "
-                sql1 = sql1 & " WHERE a.SurveryTimeID = b.SurveryTimeID AND (b.freshtype<2 OR b.freshtype>2)"
-                sql1 = sql1 & " ORDER BY a.SurveryTime DESC"
-                Dim ds1 As DataSet = Helper.SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sql1)
-                Return ConvertTableToObject(ds1.Tables(0))
+                Dim sqlAll As String = " SELECT a.SurveryTime , a.SurveryTimeID FROM dbo.SurveryTime AS a, dbo.SurveyLog AS b "
+                sqlAll = sqlAll & " WHERE a.SurveryTimeID = b.SurveryTimeID AND (b.freshtype<2 OR b.freshtype>2)"
+                sqlAll = sqlAll & " ORDER BY a.SurveryTime DESC"
+                Dim dsAll As DataSet = Helper.SqlHelper.ExecuteDataset(Me.connectionString, CommandType.Text, sqlAll)
+                Return ConvertTableToObject(dsAll.Tables(0))
             End If
 
         End Function
